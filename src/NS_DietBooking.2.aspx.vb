@@ -2,7 +2,6 @@ Imports Cylaza.Mediware.CAS.Core
 Imports Cylaza.Mediware.CAS.Domain
 Imports System.Web.UI
 Imports System.Web.UI.WebControls
-Imports System.Web
 Imports System.Web.Services
 Imports System.Collections.Generic
 Imports System.Globalization

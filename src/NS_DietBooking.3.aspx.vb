@@ -2,7 +2,7 @@ Imports System.Web.UI
 Imports System.Web.UI.WebControls
 Imports System.Web.UI.HtmlControls
 
-Imports DatamateFx40.Mediware.CAS.Domain
+Imports Cylaza.Mediware.CAS.Domain
 
 Partial Class NS_DietBooking
 

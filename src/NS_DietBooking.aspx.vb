@@ -1,6 +1,6 @@
 Imports System.Web.UI
 Imports System.Web.UI.WebControls
-Imports Cylaza.Sysatro.CAS.Domain
+Imports Cylaza.Mediware.CAS.Domain
 Imports System.Data
 Imports System.Web
 #Region "DietBook"
@@ -87,7 +87,7 @@ Partial Public Class NS_DietBooking
     ''' A new page object is built for every request, so this object is created fresh each time. It
     ''' is not shared between users and not kept between postbacks.
     ''' </summary>
-    Public _dietParamBLL As New Cylaza.Sysatro.CAS.Domain.DiataryBLL
+    Public _dietParamBLL As New Cylaza.Mediware.CAS.Domain.DiataryBLL
     ''' <summary>
     ''' Starts as an empty table with no columns on every request. Nothing stored here survives a
     ''' postback.

@@ -1,5 +1,5 @@
-Imports Datamate.Mediware.CAS.Domain
-Imports Datamate.Mediware.CAS.Core
+Imports Cylaza.Mediware.CAS.Domain
+Imports Cylaza.Mediware.CAS.Core
 Imports System.Data
 Imports System.Web
 Imports System.Runtime.Caching
@@ -16,14 +16,14 @@ Partial Public Class NS_DietBooking
 
 #Region "Protected Sub SaveStop_Click(sender As Object, e As EventArgs) Handles SaveStop.Click"
     Protected Sub SaveStop_Click(sender As Object, e As EventArgs) Handles SaveStop.Click
-        Dim InPatDietBookingBLLObj As New Datamate.Mediware.CAS.Domain.InPatDietBookingBLL
-        Dim DietBookingDTOlist As New List(Of Datamate.Mediware.CAS.Core.InPatDietBookingDto)
+        Dim InPatDietBookingBLLObj As New Cylaza.Mediware.CAS.Domain.InPatDietBookingBLL
+        Dim DietBookingDTOlist As New List(Of Cylaza.Mediware.CAS.Core.InPatDietBookingDto)
         Dim GenFunctionObj As New GenFunction
         Dim StatusValue As String
 
         Try
             For i As Integer = 0 To RptrDietBook.Items.Count - 1
-                Dim DietBookingDTO As New Datamate.Mediware.CAS.Core.InPatDietBookingDto
+                Dim DietBookingDTO As New Cylaza.Mediware.CAS.Core.InPatDietBookingDto
                 Dim hdnDietDate As New HtmlInputHidden
                 StatusValue = CType(RptrDietBook.Items(i).FindControl("hdnStatusValue"), HtmlInputHidden).Value
                 Dim stat As HtmlInputCheckBox = DirectCast(RptrDietBook.Items(i).FindControl("chkDietStatus"), HtmlInputCheckBox)
@@ -43,7 +43,7 @@ Partial Public Class NS_DietBooking
             Next
 
             For j As Integer = 0 To RptrDietBookExtra.Items.Count - 1
-                Dim DietBookingDTO As New Datamate.Mediware.CAS.Core.InPatDietBookingDto
+                Dim DietBookingDTO As New Cylaza.Mediware.CAS.Core.InPatDietBookingDto
                 Dim hdnDietDate As New HtmlInputHidden
                 StatusValue = CType(RptrDietBookExtra.Items(j).FindControl("hdnExtraStatusValue"), HtmlInputHidden).Value
                 Dim stat As HtmlInputCheckBox = DirectCast(RptrDietBookExtra.Items(j).FindControl("chkDietExtraStatus"), HtmlInputCheckBox)
@@ -174,7 +174,7 @@ Partial Public Class NS_DietBooking
 
 #Region "btnViewDiet_ServerClick"
     Protected Sub btnViewDiet_ServerClick(sender As Object, e As EventArgs) Handles btnViewDiet.ServerClick
-        Dim InPatDietBookingBLLObj As New Datamate.Mediware.CAS.Domain.InPatDietBookingBLL
+        Dim InPatDietBookingBLLObj As New Cylaza.Mediware.CAS.Domain.InPatDietBookingBLL
         Dim SlnoDiet As String
         Dim IpNO As String
         Dim GenfncObj As New GenFunction
@@ -215,8 +215,8 @@ Partial Public Class NS_DietBooking
         Dim EDate As Date
 
         Dim DietDateVal As String = ""
-        Dim InPatDietBookingBLLObj As New Datamate.Mediware.CAS.Domain.InPatDietBookingBLL
-        Dim InPatDietBookingDTOObj As New Datamate.Mediware.CAS.Core.InPatDietBookingDto
+        Dim InPatDietBookingBLLObj As New Cylaza.Mediware.CAS.Domain.InPatDietBookingBLL
+        Dim InPatDietBookingDTOObj As New Cylaza.Mediware.CAS.Core.InPatDietBookingDto
         Dim Dattable As DataTable = New DataTable
         Dim DATAT As DataTable = New DataTable
         Dim extradatatable As DataTable = New DataTable

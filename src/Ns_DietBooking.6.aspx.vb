@@ -9,7 +9,7 @@ Imports System.Web.Services
 Imports System.Data
 Imports System.Text
 Imports System.Web
-Imports Cylaza.Sysatro.CAS.Domain
+Imports Cylaza.Mediware.CAS.Domain
 Imports System.Drawing
 Imports Microsoft.VisualBasic
 #End Region
@@ -21,7 +21,7 @@ Partial Public Class NS_DietBooking
 
     Protected Sub btnSortSupplyTimeEntry_ServerClick(sender As Object, e As EventArgs) Handles btnSortSupplyTimeEntry.ServerClick
         Dim objGenFun As New GenFunction
-        Dim objDietBooking As New Cylaza.Sysatro.CAS.Domain.InPatDietBookingBLL
+        Dim objDietBooking As New Cylaza.Mediware.CAS.Domain.InPatDietBookingBLL
         Dim mdttable As DataTable
         Dim drRow As DataRow
         Dim dt As New DataTable
@@ -105,7 +105,7 @@ Partial Public Class NS_DietBooking
 
     Protected Sub btnSoutSupplyTimeExtra_ServerClick(sender As Object, e As EventArgs) Handles btnSoutSupplyTimeExtra.ServerClick
         Dim objGenFun As New GenFunction
-        Dim objDietBooking As New Cylaza.Sysatro.CAS.Domain.InPatDietBookingBLL
+        Dim objDietBooking As New Cylaza.Mediware.CAS.Domain.InPatDietBookingBLL
         Dim mdttable As DataTable
         Dim drRow As DataRow
         Dim dt As New DataTable
@@ -200,7 +200,7 @@ Partial Public Class NS_DietBooking
         Dim objGenFun As New GenFunction
         Dim dtresult As String = "N"
         Dim DbDate As Date
-        Dim obj As New Cylaza.Sysatro.CAS.Domain.DietApprovalBLL
+        Dim obj As New Cylaza.Mediware.CAS.Domain.DietApprovalBLL
         Try
             Dim DbDate1 As String = paramData("dbddate")
             objGenFun.ConvertToDate(DbDate1, DbDate, "dd/MM/yyyy")

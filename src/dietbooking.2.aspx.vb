@@ -312,6 +312,46 @@ Partial Class NS_DietBooking
         hdnloadfrom.Value = "Y"
 
     End Sub
+    Public Sub InserUpdateNewDiet()
+        Dim genObj As New GenFunction
+        Dim saved As Boolean
+        If hdnPageState.Value = "E" Then
+            saved = UpdateEntry()
+        Else
+            saved = saveData()
+        End If
+        If saved Then
+            genObj.RunScript(Me, "ShowError('Info','Diet Saved Successfully');", False)
+            RefreshDietEntry()
+        Else
+            genObj.RunScript(Me, "ShowError('Error','Diet not saved');", False)
+            RunScript("$('#btSave').removeAttr('disabled');", False)
+        End If
+    End Sub
+
+    Public Sub DietChange()
+        Dim genObj As New GenFunction
+        If changeDiet() Then
+            genObj.RunScript(Me, "ShowError('Info','Diet Changed Successfully');", False)
+            RefreshDietEntry()
+        Else
+            genObj.RunScript(Me, "ShowError('Error','Diet not changed');", False)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' After a save the entry grids start empty for a new booking and the history shows what was
+    ''' stored.
+    ''' </summary>
+    Private Sub RefreshDietEntry()
+        hdnPageState.Value = "I"
+        hdnEditSlNo.Value = ""
+        Sel_DietSetting.Disabled = False
+        initializeRepeaterTable()
+        GetDietSetDates()
+        GetdietBookedHistory()
+    End Sub
+
     Public Function changeDiet() As Boolean
         Dim objDietBookingDto As New InPatDietBookingDto()
         Dim objDietBookingBLL As New InPatDietBookingBLL()

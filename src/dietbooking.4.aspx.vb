@@ -3,7 +3,6 @@ Imports Cylaza.Mediware.CAS.Core
 Imports Cylaza.Mediware.CAS.Domain
 Imports System.Data
 Imports System.Data.SqlClient
-Imports System.Web
 Imports System.Web.Services
 Imports System.Web.UI
 Imports System.Web.UI.HtmlControls

@@ -228,6 +228,31 @@ Partial Public Class NS_DietBooking
 
 #Region " Command Events"
 
+    Protected Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        If IsPostBack Then Exit Sub
+        HOCautoscheduleornot()
+        chkdietarycharge()
+        LoadSpecificRights()
+        ' The dietary office opens the page empty and loads the patient through the search.
+        If Request("CallFrom") <> "DTDietbooking" Then
+            LoadInPatientInfo()
+            GetDietSetDates()
+            GetdailyDietList()
+            GetdietBookedHistory()
+        End If
+        initializeRepeaterTable()
+        If Request("DietGroup") = "Y" Then
+            LoadEditedUsers()
+        Else
+            lblEdituser.Visible = False
+            lblNSuser.Visible = False
+        End If
+        hdnPageState.Value = "I"
+        If Request("CallFrom") = "DtAppr" And Request("DBslno") <> "" Then
+            LoadDietDetl(Request("DBslno"))
+        End If
+    End Sub
+
     Private Sub HOCautoscheduleornot()
         Dim objDBL As New DiataryBLL
         Dim strautoschedule As String = ""

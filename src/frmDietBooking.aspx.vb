@@ -16,7 +16,7 @@ Imports System.Web.Caching
 Imports System.Web.UI.WebControls.WebControl
 Imports System.Web.UI.Page
 Imports System.Web.SessionState
-Imports CAS_Diet_Domain
+Imports Cylaza.Mediware.CAS.Domain
 Partial Public Class NS_DietBooking
     Inherits System.Web.UI.Page
     Implements System.Web.SessionState.IRequiresSessionState

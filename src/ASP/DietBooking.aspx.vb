@@ -4,7 +4,7 @@ Imports System.Web.Services
 Imports System.Web.Services.Protocols
 Imports System.Web.Script.Services
 Imports System.Web.Script.Serialization
-Imports CylazaFx40.Sysatro.CAS.Core
+Imports Cylaza.Mediware.CAS.Core
 Namespace ASP
 Partial Public Class ns_dietbooking_aspx
     Inherits Global.NS_DietBooking
@@ -483,7 +483,7 @@ Partial Public Class ns_dietbooking_aspx
     <System.Diagnostics.DebuggerNonUserCode()> _
     Private Function __BuildControl__control59() As System.Web.UI.HtmlControls.HtmlSelect
         Dim __ctrl As System.Web.UI.HtmlControls.HtmlSelect
-        __ctrl = New System.Web.UI.HtmlControls.HtmlSelect
+        __ctrl = New TemplateHtmlSelect
 
         __ctrl.TemplateControl = Me
         ''# ID 

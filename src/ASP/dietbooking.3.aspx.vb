@@ -1,7 +1,7 @@
 Imports System.Web.Services
 Imports System.Web.Script.Services
-Imports CylazaFx40.Sysatro.CAS.Domain
-Imports CylazaFx40.Sysatro.CAS.Core
+Imports Cylaza.Mediware.CAS.Domain
+Imports Cylaza.Mediware.CAS.Core
 Imports System.Data.SqlClient
 Imports System.Web
 Imports System.Web.UI
@@ -10,18 +10,6 @@ Namespace ASP
 Partial Public Class ns_dietbooking_aspx
     Inherits NS_DietBooking
 
-    Protected WithEvents lblNSuser As Global.System.Web.UI.HtmlControls.HtmlGenericControl
-    Protected WithEvents GoBack As Global.System.Web.UI.HtmlControls.HtmlInputButton
-    Protected WithEvents ViewButton As Global.System.Web.UI.HtmlControls.HtmlInputButton
-    Protected WithEvents btSave As Global.System.Web.UI.WebControls.Button
-    Protected WithEvents CloseButton As Global.System.Web.UI.HtmlControls.HtmlInputButton
-    Protected WithEvents stopDietList As Global.System.Web.UI.HtmlControls.HtmlInputButton
-    Protected WithEvents btnSortSupplyTimeEntry As Global.System.Web.UI.HtmlControls.HtmlInputButton
-    Protected WithEvents btnSoutSupplyTimeExtra As Global.System.Web.UI.HtmlControls.HtmlInputButton
-    Protected WithEvents btnloaddiet As Global.System.Web.UI.HtmlControls.HtmlInputButton
-    Protected WithEvents UpdatePanel1 As Global.System.Web.UI.UpdatePanel
-    Protected WithEvents hidSlidePanelSatus As Global.System.Web.UI.HtmlControls.HtmlInputHidden
-    Protected WithEvents DietBooking As Global.System.Web.UI.HtmlControls.HtmlForm
 
     <DebuggerNonUserCode()>
     Private Function __BuildControllblNSuser() As Global.System.Web.UI.HtmlControls.HtmlGenericControl
@@ -406,7 +394,7 @@ Partial Public Class ns_dietbooking_aspx
         ' assign, such as btSave and lblNSuser.
         ctrl.ContentTemplate = New CompiledTemplateBuilder(New BuildTemplateMethod(AddressOf __BuildControl__control9))
         ctrl.ID = "UpdatePanel1"
-        CType(ctrl, IAttributeAccessor).SetAttribute("style", "width: 100%; height: 100%")
+        TryCast(CObj(ctrl), IAttributeAccessor)?.SetAttribute("style", "width: 100%; height: 100%")
         __BuildControl__control183(ctrl.Triggers)
         Return ctrl
     End Function

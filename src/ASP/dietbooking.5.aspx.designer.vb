@@ -306,7 +306,7 @@ Partial Public Class ns_dietbooking_aspx
     <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
     Private Function __BuildControl__control96() As System.Web.UI.HtmlControls.HtmlSelect
         Dim __ctrl As System.Web.UI.HtmlControls.HtmlSelect
-        __ctrl = New System.Web.UI.HtmlControls.HtmlSelect
+        __ctrl = New TemplateHtmlSelect
         
         __ctrl.TemplateControl = Me
         

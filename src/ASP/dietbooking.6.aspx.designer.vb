@@ -198,7 +198,7 @@ Partial Public Class ns_dietbooking_aspx
 
     <DebuggerNonUserCode()>
     Private Function __BuildControl__control145() As HtmlSelect
-        Dim ctrl As New HtmlSelect()
+        Dim ctrl As New TemplateHtmlSelect()
         ctrl.TemplateControl = Me
         ctrl.ID = "OptExtra_PersonType"
         CType(ctrl, IAttributeAccessor).SetAttribute("class", "input_allocate bedshift_popup_txt2 Mandatory jumpFocusToNext clsNPOStatus")

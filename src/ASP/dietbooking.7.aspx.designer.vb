@@ -14,7 +14,7 @@ Partial Public Class ns_dietbooking_aspx
         Me.div_extraItemTable = ctrl
         ctrl.TemplateControl = Me
         ctrl.ID = "div_extraItemTable"
-        CType(ctrl, IAttributeAccessor).SetAttribute("style", "display: block; padding: 2px; overflow: auto;display:none;min-height:100px;")
+        CType(ctrl, IAttributeAccessor).SetAttribute("style", "padding: 2px; overflow: auto;display:none;min-height:100px;")
         Dim repeater As Repeater
         Dim parser As IParserAccessor = ctrl
         parser.AddParsedSubObject(New LiteralControl(vbCrLf & "                            "))
