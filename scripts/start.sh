@@ -20,7 +20,7 @@ psql_admin() { runuser -u postgres -- psql -qtAX "$@"; }
   psql_admin -c "CREATE ROLE dietbooking LOGIN PASSWORD 'dietbooking'"
 [ "$(psql_admin -c "SELECT 1 FROM pg_database WHERE datname='dietbooking'")" = 1 ] ||
   runuser -u postgres -- createdb -O dietbooking dietbooking
-PGPASSWORD=dietbooking psql -qX -h 127.0.0.1 -U dietbooking -d dietbooking -v ON_ERROR_STOP=1 -f db/schema.sql >/dev/null
+PGPASSWORD=dietbooking PGOPTIONS=--client-min-messages=warning psql -qX -h 127.0.0.1 -U dietbooking -d dietbooking -v ON_ERROR_STOP=1 -f db/schema.sql >/dev/null
 
 cat > "$RUN/nginx.conf" <<CONF
 pid $RUN/nginx.pid;
