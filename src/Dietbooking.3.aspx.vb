@@ -105,11 +105,10 @@ Partial Class NS_DietBooking
                         drow("ChangeTodays") = DirectCast(.Items(i).FindControl("hdnChangetodays"), HtmlInputHidden).Value
                         drow("DietIfBilled") = DirectCast(.Items(i).FindControl("hdnBilled"), HtmlInputHidden).Value
                         drow("Qty") = DirectCast(.Items(i).FindControl("hdnDietQty"), HtmlInputHidden).Value
-                        ' After the loop, ItemSlno holds the id of the last row in grid order, and
-                        ' a new row gets that plus one: ids 1, 2, 3 give 4, and an empty grid
-                        ' gives 1. The assignment converts the string column to Integer and throws
-                        ' if the hidden value is not numeric.
-                        ItemSlno = drow("ItemSlno")
+                        ' After the loop, ItemSlno holds the largest row id, and a new row gets
+                        ' that plus one: ids 2, 3, 1 (sorted by supply time) give 4, and an empty
+                        ' grid gives 1. The conversion throws if the hidden value is not numeric.
+                        ItemSlno = Math.Max(ItemSlno, CInt(drow("ItemSlno")))
                         dtDietEntry.Rows.Add(drow)
                     Next
                 End With

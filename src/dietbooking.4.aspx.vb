@@ -122,7 +122,7 @@ Partial Class NS_DietBooking
                         dtrow("ChangeTodays") = CType(.Items(i).FindControl("hidExtraDietAddToday"), HtmlInputHidden).Value
                         dtrow("DietIfBilled") = CType(.Items(i).FindControl("hdnBilled"), HtmlInputHidden).Value
                         dtrow("ItemRemarks") = CType(.Items(i).FindControl("hdnItemRmrks"), HtmlInputHidden).Value
-                        intReapeatSlno = CInt(dtrow("ItemSlno"))
+                        intReapeatSlno = Math.Max(intReapeatSlno, CInt(dtrow("ItemSlno")))
                         dtthreeDays.Rows.Add(dtrow)
                     Next
                 End With
@@ -159,9 +159,9 @@ Partial Class NS_DietBooking
                         dtrow = dtthreeDays.NewRow
                         intslno = intslno + 1
                         dtrow("slNo") = intslno
-                        ' intReapeatSlno holds the ItemSlno of the last row read above, not the
-                        ' largest one. With rows 1, 2 and 5 the new row gets 6, and with an empty
-                        ' list it gets 1.
+                        ' intReapeatSlno holds the largest ItemSlno read above, whatever the row
+                        ' order. With rows 2, 5 and 1 the new row gets 6, and with an empty list
+                        ' it gets 1.
                         dtrow("ItemSlno") = CInt(intReapeatSlno + 1)
                     Else
                         GF.RunScript(Me, "ShowError('Warning','Item already added');", False)

@@ -48,6 +48,12 @@ Public Class PageClient
         Return m.Groups(1).Value
     End Function
 
+    ''' <summary>The texts of the messages the response shows: ShowError('Kind','Text') in the scripts the server registered.</summary>
+    Public Function Messages() As String()
+        Dim registered As String = String.Concat(Regex.Matches(Html, "//<!\[CDATA\[(.*?)//\]\]>", RegexOptions.Singleline).Cast(Of Match)().Select(Function(m) m.Groups(1).Value))
+        Return Regex.Matches(registered, "ShowError\('\w+','([^']*)'\)").Cast(Of Match)().Select(Function(m) m.Groups(1).Value).ToArray()
+    End Function
+
     Public Function Value(fieldName As String) As String
         Return FormFields().Where(Function(f) f.Key = fieldName).Select(Function(f) f.Value).FirstOrDefault()
     End Function
