@@ -19,7 +19,7 @@ Public Class PageClient
         Return Take(_http.GetAsync(Url).Result)
     End Function
 
-    ''' <summary>Posts the form back. A name ending in ".x" clicks an image button.</summary>
+    ''' <summary>Posts the form back. A name ending in ".x" clicks an image button; Mono takes the click only with a value.</summary>
     Public Function Post(clicked As String, Optional changes As Dictionary(Of String, String) = Nothing, Optional clickedValue As String = "") As PageClient
         Dim fields As List(Of KeyValuePair(Of String, String)) = FormFields()
         If changes IsNot Nothing Then
