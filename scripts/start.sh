@@ -8,6 +8,10 @@ RUN=$ROOT/run
 PORT=${DIET_PORT:-8080}
 FASTCGI_PORT=${DIET_FASTCGI_PORT:-9000}
 mkdir -p "$RUN" site/js site/App_Data
+for pid in "$RUN"/nginx.pid "$RUN"/fastcgi.pid; do   # started before: start again
+  [ -f "$pid" ] && kill "$(cat "$pid")" 2>/dev/null && sleep 1
+  rm -f "$pid"
+done
 
 dotnet build src/App.vbproj -nologo -v q
 dotnet build stubs/SignIn/SignIn.vbproj -nologo -v q
