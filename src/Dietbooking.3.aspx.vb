@@ -77,7 +77,7 @@ Partial Class NS_DietBooking
                     objGen.RunScript(Me, "dietRepeaterControlReset();", False)
                     Exit Sub
                 ElseIf DirectCast(objFootercontrol.FindControl("hdnFooterDietCode"), HtmlInputHidden).Value = "" Then
-                    objGen.RunScript(Me, "ShowError('Warning','Diet Type cannot be blank');$('RptrDietEntryTable_txt_DietType').focus();", False)
+                    objGen.RunScript(Me, "ShowError('Warning','Diet Type cannot be blank');$('#RptrDietEntryTable_txt_DietType').focus();", False)
                     DirectCast(objFootercontrol.FindControl("txt_DietType"), HtmlInputText).Focus()
                     objGen.RunScript(Me, "dietRepeaterControlReset();", False)
                     AccordionState.Value = 1
@@ -148,7 +148,7 @@ Partial Class NS_DietBooking
                         ' A duplicate means the same person type, diet code and supply code on a
                         ' row that is not cancelled ("C"). By-Stander entries skip the test and
                         ' may repeat.
-                        If dtDietEntry.Select("PersonType='" & DirectCast(objFootercontrol2.FindControl("hdnFooterPersonType"), HtmlInputHidden).Value & "' AND DietCode='" & DirectCast(objFootercontrol2.FindControl("hdnFooterDietCode"), HtmlInputHidden).Value & "' AND SupplyCode='" & DirectCast(objFootercontrol2.FindControl("hidFooterSupplyCode"), HtmlInputHidden).Value & "' AND ItemCancel <> 'C' ").Count = 0 Or DirectCast(objFootercontrol2.FindControl("hdnFooterPersonType"), HtmlInputHidden).Value = "By-Stander" Then
+                        If dtDietEntry.Select("PersonType='" & DirectCast(objFootercontrol2.FindControl("hdnFooterPersonType"), HtmlInputHidden).Value & "' AND DietCode='" & DirectCast(objFootercontrol2.FindControl("hdnFooterDietCode"), HtmlInputHidden).Value & "' AND SupplyCode='" & DirectCast(objFootercontrol2.FindControl("hidFooterSupplyCode"), HtmlInputHidden).Value & "' AND ItemCancel <> 'C' ").Count = 0 Or DirectCast(objFootercontrol2.FindControl("hdnFooterPersonType"), HtmlInputHidden).Value = "B" Then
                             drow = dtDietEntry.NewRow()
                             slno = slno + 1
                             ' The column name is matched without regard to case here, so "SlNo"
@@ -203,7 +203,8 @@ Partial Class NS_DietBooking
 
                 Dtdate = objIpDietBook.getDietBookedSummary(CriteriaDto, PersonType)
 
-                If Dtdate.Rows.Count > 0 Then
+                ' With no booking, only a change of plan is checked: it needs a booking to change.
+                If Dtdate.Rows.Count > 0 Or Sel_DietSetting.Value = "CP" Then
                     ' Change plan ("CP") checks a single date, so txt_CPDate is used for both
                     ' ends. A value not in dd/MM/yyyy form leaves Date.MinValue in the variable,
                     ' and that value then enters the comparison below.
@@ -271,12 +272,9 @@ Partial Class NS_DietBooking
                     End If
                 End If
 
-                ' The duplicate test runs again after the footer values are written into drow. For
-                ' a new row the table is unchanged since the first test, so the row is appended.
-                ' For an edited row, drow is already in the table and was updated in place; unless
-                ' it is cancelled it matches itself, so the count is nonzero and it is not added a
-                ' second time.
-                If dtDietEntry.Select("PersonType='" & DirectCast(objFootercontrol2.FindControl("hdnFooterPersonType"), HtmlInputHidden).Value & "' AND DietCode='" & DirectCast(objFootercontrol2.FindControl("hdnFooterDietCode"), HtmlInputHidden).Value & "' AND SupplyCode='" & DirectCast(objFootercontrol2.FindControl("hidFooterSupplyCode"), HtmlInputHidden).Value & "' AND ItemCancel <> 'C' ").Count = 0 Or DirectCast(objFootercontrol2.FindControl("hdnFooterPersonType"), HtmlInputHidden).Value = "By-Stander" Then
+                ' A new row, which passed the duplicate test above, is appended. An edited row is
+                ' already in the table and was updated in place, so it is not added a second time.
+                If drow.RowState = DataRowState.Detached Then
                     dtDietEntry.Rows.Add(drow)
                 End If
                 objFootercontrol2 = Nothing

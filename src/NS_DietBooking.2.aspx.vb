@@ -24,7 +24,7 @@ Partial Class NS_DietBooking
                 objdietBkdHis.InPatNo = hdnipno.Value
             End If
         Else
-            objdietBkdHis.InPatNo = Request.QueryString("IpNo").ToString
+            objdietBkdHis.InPatNo = Request.QueryString("IpNo")
         End If
         If ((objdietBkdHis.InPatNo <> "") And (objdietBkdHis.InPatNo <> "0")) Then
             tblDietHistry = DBLDietBoking.getDietBookedSummary(objdietBkdHis, "")
@@ -336,7 +336,7 @@ Partial Class NS_DietBooking
                 End If
             Next
             If iDietfromGrp < 1 And chk_Restart.Checked = False Then
-                Gn.RunScript(Me, "ShowError('Warning','Please Add Diet Group');$('RptDietGroup_txt_DietType').focus();", False)
+                Gn.RunScript(Me, "ShowError('Warning','Please Add Diet Group');$('#RptDietGroup_txt_DietType').focus();", False)
                 Gn.RunScript(Me, "DispNpo();", False)
                 Return False
             End If
@@ -360,7 +360,7 @@ Partial Class NS_DietBooking
                 End If
             Next
             If iCounter < 1 And iExtraCounter < 1 And chk_Restart.Checked = False Then
-                Gn.RunScript(Me, "ShowError('Warning','Please Add Item');$('RptrDietEntryTable_txt_DietType').focus();", False)
+                Gn.RunScript(Me, "ShowError('Warning','Please Add Item');$('#RptrDietEntryTable_txt_DietType').focus();", False)
                 Gn.RunScript(Me, "DispNpo();", False)
                 Return False
             End If

@@ -100,11 +100,18 @@ Partial Class NS_DietBooking
                     ' A footer ItemSlno that matches an existing row means EditRow loaded that
                     ' row. That row is then overwritten below instead of a new row being made.
                     If DtDietGroup.Select("ItemSlno='" & CType(.FindControl("hidFootItemSlno"), HtmlInputHidden).Value & "'").Count <> 0 Then
+                        ' Another row not cancelled may not hold the same PersonType and DgCode.
+                        If DtDietGroup.Select("PersonType='" & CType(.FindControl("hdnFooterPersonType"), HtmlInputHidden).Value & "' AND DgCode='" & CType(.FindControl("hdnFooterDietCode"), HtmlInputHidden).Value & "'  AND ItemCancel <> 'C' AND ItemSlno <> '" & CType(.FindControl("hidFootItemSlno"), HtmlInputHidden).Value & "'").Count <> 0 Then
+                            fn.RunScript(Me, "ShowError('Warning','Diet schedule already added');", False)
+                            CType(.FindControl("OptDiet_PersonType"), HtmlSelect).Focus()
+                            fn.RunScript(Me, "dietRepeaterControlReset();", False)
+                            Exit Sub
+                        End If
                         NewDRDg = DtDietGroup.Select("ItemSlno='" & CType(.FindControl("hidFootItemSlno"), HtmlInputHidden).Value & "'").FirstOrDefault
                     Else
                         ' The same PersonType and DgCode may appear only once among rows not
                         ' cancelled. "By-Stander" is exempt and may repeat.
-                        If DtDietGroup.Select("PersonType='" & CType(.FindControl("hdnFooterPersonType"), HtmlInputHidden).Value & "' AND DgCode='" & CType(.FindControl("hdnFooterDietCode"), HtmlInputHidden).Value & "'  AND ItemCancel <> 'C' ").Count = 0 Or CType(.FindControl("hdnFooterPersonType"), HtmlInputHidden).Value = "By-Stander" Then
+                        If DtDietGroup.Select("PersonType='" & CType(.FindControl("hdnFooterPersonType"), HtmlInputHidden).Value & "' AND DgCode='" & CType(.FindControl("hdnFooterDietCode"), HtmlInputHidden).Value & "'  AND ItemCancel <> 'C' ").Count = 0 Or CType(.FindControl("hdnFooterPersonType"), HtmlInputHidden).Value = "B" Then
                             NewDRDg = DtDietGroup.NewRow()
                             SerialIncDg = SerialIncDg + 1
                             NewDRDg("SlNo") = SerialIncDg
@@ -127,8 +134,8 @@ Partial Class NS_DietBooking
                     NewDRDg("DgOrder") = CType(.FindControl("hidFooterDietOrder"), HtmlInputHidden).Value
                     hdnslnoitem.Value = CType(.FindControl("hidFooterSerialNo"), HtmlInputHidden).Value
                     hdndietgroup.Value = CType(.FindControl("hdnFooterDietCode"), HtmlInputHidden).Value
-                    ' Repeats the duplicate test from the branch above before adding the row.
-                    If DtDietGroup.Select("PersonType='" & CType(.FindControl("hdnFooterPersonType"), HtmlInputHidden).Value & "' AND DgCode='" & CType(.FindControl("hdnFooterDietCode"), HtmlInputHidden).Value & "'  AND ItemCancel <> 'C' ").Count = 0 Or CType(.FindControl("hdnFooterPersonType"), HtmlInputHidden).Value = "By-Stander" Then
+                    ' A new row is added; an edited row is already in the table, updated in place.
+                    If NewDRDg.RowState = DataRowState.Detached Then
                         DtDietGroup.Rows.Add(NewDRDg)
                     End If
                 End With
@@ -306,9 +313,8 @@ Partial Class NS_DietBooking
         ElseIf Request("CallFrom") = "DTDietbooking" Then
             objInPatDietBookingDto.InPatNo = hdnipno.Value
         Else
-            ' Request.QueryString returns Nothing when IpNo is absent. Calling ToString on it then
-            ' throws, so IpNo must be in the query string on this path.
-            objInPatDietBookingDto.InPatNo = Request.QueryString("IpNo").ToString
+            ' Request.QueryString returns Nothing when IpNo is absent; the lookup then finds no row.
+            objInPatDietBookingDto.InPatNo = Request.QueryString("IpNo")
         End If
 
         DtEditUsers = inpatdietbookingbll.GetEditUsers(objInPatDietBookingDto)

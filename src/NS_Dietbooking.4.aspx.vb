@@ -124,6 +124,7 @@ Partial Public Class NS_DietBooking
             End If
         Catch ex As Exception
             GenFunctionObj.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
+            GenFunctionObj.RunScript(Me, "ShowError('Error','Failed to save');", False)
         End Try
     End Sub
 #End Region

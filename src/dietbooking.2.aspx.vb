@@ -233,8 +233,8 @@ Partial Class NS_DietBooking
                 objDietBookingDto.PatientNo = hdnptno.Value
                 objDietBookingDto.InPatNo = hdnipno.Value
             Else
-                objDietBookingDto.PatientNo = Request.QueryString("Pt_No").ToString()
-                objDietBookingDto.InPatNo = Request.QueryString("IpNo").ToString()
+                objDietBookingDto.PatientNo = Request.QueryString("Pt_No")
+                objDietBookingDto.InPatNo = Request.QueryString("IpNo")
 
             End If
             If objDietBookingDto.PatientNo <> "" And objDietBookingDto.PatientNo <> "0" Then

@@ -85,10 +85,9 @@ Partial Class NS_DietBooking
                     GF.RunScript(Me, "ResetDatePickers();", True)
                     Exit Sub
                 Else
-                    ' The text is converted to a number for this comparison, so "0", "00" and
-                    ' "0.0" are all refused. The blank check above keeps an empty string from
-                    ' reaching the conversion.
-                    If CType(SessCtrl.FindControl("txt_qty"), HtmlInputText).Value = 0 Then
+                    ' Val reads the number the text starts with, so "0", "00", "0.0" and text that
+                    ' is not a number are all refused.
+                    If Val(CType(SessCtrl.FindControl("txt_qty"), HtmlInputText).Value) = 0 Then
                         GF.RunScript(Me, "ShowError('Warning','Qty cannot be zero');", False)
                         CType(SessCtrl.FindControl("txt_qty"), HtmlInputText).Focus()
                         GF.RunScript(Me, "ExtraDietRepeaterControlReset();", False)
@@ -219,8 +218,8 @@ Partial Class NS_DietBooking
                 Dim NewBookToDate As Date
 
                 ' The clash check runs only when the booked summary returns rows. With none, the
-                ' add goes ahead without any date check.
-                If dtdb.Rows.Count > 0 Then
+                ' add goes ahead without any date check, but a change of plan is refused.
+                If dtdb.Rows.Count > 0 Or Sel_DietSetting.Value = "CP" Then
                     If Sel_DietSetting.Value = "CP" Then
                         ' A change of plan uses the single CP date as both start and end. If
                         ' parsing fails, TryParseExact leaves the date at Date.MinValue, and that
@@ -275,9 +274,9 @@ Partial Class NS_DietBooking
                         Exit Sub
                     End If
                 End If
-                ' A new row has already passed this same filter earlier, so it is added here. An
+                ' A new row has already passed the duplicate filter earlier, so it is added here. An
                 ' edited row is already in the table and must not be added a second time.
-                If dtthreeDays.Select("PersonType='" & CType(objhidFooterItemNo.FindControl("hdnFooterExtraPatType"), HtmlInputHidden).Value & "' AND ItemCode='" & CType(objhidFooterItemNo.FindControl("hidFooteritemCode"), HtmlInputHidden).Value & "' AND SuplyCode='" & CType(objhidFooterItemNo.FindControl("hidFooterSupplyTimeCode"), HtmlInputHidden).Value & "' AND ItemCancel <> 'C' ").Count = 0 Then
+                If dtrow.RowState = DataRowState.Detached Then
                     dtthreeDays.Rows.Add(dtrow)
                 End If
                 ' This is set after Rows.Add. dtrow is still the table's own row, so the remark

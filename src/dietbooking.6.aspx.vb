@@ -236,7 +236,7 @@ Partial Public Class NS_DietBooking
         ElseIf Request("CallFrom") = "DTDietbooking" Then
             imgBtn_doctorDiagnosis.Attributes.Add("data-ipno", hdnipno.Value)
         Else
-            imgBtn_doctorDiagnosis.Attributes.Add("data-ipno", Request.QueryString("IpNo").ToString())
+            imgBtn_doctorDiagnosis.Attributes.Add("data-ipno", Request.QueryString("IpNo"))
         End If
         genFn.RunScript(Me, "DivAccordion();", False)
 

@@ -137,14 +137,14 @@ Partial Public Class NS_DietBooking
                     End If
                 End If
             Else
-                objDt = objBL.GetInPatientInfo(Request.QueryString.Item("IpNo").ToString)
+                objDt = objBL.GetInPatientInfo(Request.QueryString.Item("IpNo"))
                 If objDt.Rows.Count > 0 Then
                     hdnDocodeNO.Value = IIf(IsDBNull(objDt.Rows(0).Item("DoCode")), "", objDt.Rows(0).Item("DoCode"))
                 End If
-                divLbl_pId.InnerText = Request.QueryString.Item("Pt_No").ToString
-                hdnPatNo.Value = Request.QueryString.Item("Pt_No").ToString
-                divLbl_IpNo.InnerText = Request.QueryString.Item("IpNo").ToString
-                hdnipno.Value = Request.QueryString.Item("IpNo").ToString
+                divLbl_pId.InnerText = Request.QueryString.Item("Pt_No")
+                hdnPatNo.Value = Request.QueryString.Item("Pt_No")
+                divLbl_IpNo.InnerText = Request.QueryString.Item("IpNo")
+                hdnipno.Value = Request.QueryString.Item("IpNo")
             End If
             CheckNpoStatus()
             If objDt.Rows.Count > 0 Then
@@ -168,21 +168,21 @@ Partial Public Class NS_DietBooking
                 End Select
                 AgeVal.Append(GenderAge & "/")
 
-                If Not IsDBNull(objDt.Rows(0).Item("YearAge")) And objDt.Rows(0).Item("YearAge") > 0 Then
+                If Not IsDBNull(objDt.Rows(0).Item("YearAge")) AndAlso objDt.Rows(0).Item("YearAge") > 0 Then
                     AgeVal.Append(objDt.Rows(0).Item("YearAge").ToString & "Y ")
                 End If
 
-                If Not IsDBNull(objDt.Rows(0).Item("MonthAge")) And objDt.Rows(0).Item("MonthAge") > 0 Then
+                If Not IsDBNull(objDt.Rows(0).Item("MonthAge")) AndAlso objDt.Rows(0).Item("MonthAge") > 0 Then
                     AgeVal.Append(objDt.Rows(0).Item("MonthAge").ToString & "M ")
                 End If
 
-                If Not IsDBNull(objDt.Rows(0).Item("DayAge")) And objDt.Rows(0).Item("DayAge") > 0 Then
+                If Not IsDBNull(objDt.Rows(0).Item("DayAge")) AndAlso objDt.Rows(0).Item("DayAge") > 0 Then
                     AgeVal.Append(objDt.Rows(0).Item("DayAge").ToString & "D")
                 End If
 
                 AgeVal.Append("</span>")
 
-                divLbl_PatientName.InnerHtml = objDt.Rows(0).Item("PatientName") & ",    " & AgeVal.ToString
+                divLbl_PatientName.InnerHtml = HttpUtility.HtmlEncode(objDt.Rows(0).Item("PatientName")) & ",    " & AgeVal.ToString
 
 
                 If Not IsDBNull(objDt.Rows(0).Item("DoctorName")) Then
@@ -334,7 +334,7 @@ Partial Public Class NS_DietBooking
         dtGroup.Columns.Add("DgCode")
         dtGroup.Columns.Add("ItemCancel")
 
-        RptDietGroup.DataSource = dtDietEntryTable
+        RptDietGroup.DataSource = dtGroup
         RptDietGroup.DataBind()
     End Sub
 

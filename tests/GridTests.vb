@@ -51,8 +51,8 @@ Public Class GridTests
                      "txt_FootersupplyTime", supply, "hidFooteritemCode", item, "txt_Item", item, "txt_qty", qty, "hdnExtraChargable", "N"})
     End Function
 
-    Private Shared Function AddGroup(page As PageClient, code As String) As PageClient
-        Return Click(page, Groups, "DietListingImagebtnAdd", fields:={"OptDiet_PersonType", "P", "hdnFooterPersonType", "P", "hdnFooterDietCode", code, "txt_DietType", code})
+    Private Shared Function AddGroup(page As PageClient, code As String, Optional person As String = "P") As PageClient
+        Return Click(page, Groups, "DietListingImagebtnAdd", fields:={"OptDiet_PersonType", person, "hdnFooterPersonType", person, "hdnFooterDietCode", code, "txt_DietType", code})
     End Function
 
     ''' <summary>The footer's person-type select: its options' values, in order.</summary>
@@ -63,7 +63,8 @@ Public Class GridTests
 
     <Fact>
     Public Sub OpeningForAnAdmissionShowsHeaderBookingHistoryAndDailyTemplates()
-        Dim ip = NewAdmission()
+        ' Stored with markup in the name and no birth date, so no age.
+        Dim ip = NewAdmission("Test <b>Patient</b>")
         Dim day = Date.Today.AddDays(30)
         Dim booking As New InPatDietBookingDto With {.InPatNo = ip, .PatientNo = ip, .HospitalCode = "HO1", .UserCode = "U001", .BookedDate = day, .BookedToDate = day.AddDays(1), .DietRemarks = "No salt"}
         booking.DietList.Add(New DietItem With {.DietBookedToPerson = "P", .DietCode = "SOFT", .SupplyTimeCode = "L", .Qty = "1"})
@@ -71,7 +72,7 @@ Public Class GridTests
 
         Dim page = Open(ip)
         Assert.Equal(ip, Text(page, "divLbl_pId"))
-        Assert.StartsWith("Test Patient,", Text(page, "divLbl_PatientName"))
+        Assert.StartsWith("Test &lt;b&gt;Patient&lt;/b&gt;,", Text(page, "divLbl_PatientName"))
         Assert.Equal(ip, Text(page, "divLbl_IpNo"))
         Assert.Equal("Ward 1", Text(page, "divLbl_NursingStation"))
         Assert.Equal("101-A", Text(page, "divLbl_BedNo"))
@@ -97,6 +98,11 @@ Public Class GridTests
         Assert.Equal("", Text(page, "divLbl_pId"))
 
         page.PostBackEvent("btnSearch", New Dictionary(Of String, String) From {{"Txtptno", ""}})
+        Assert.Equal({"Please Enter Patient ID."}, page.Messages())
+
+        ' Opened with no admission number and not by the dietary office, it opens and searches too.
+        page = New PageClient().Get("/NS/DietBooking.aspx?Cmodule=NS").PostBackEvent("btnSearch")
+        Assert.Equal(Net.HttpStatusCode.OK, page.StatusCode)
         Assert.Equal({"Please Enter Patient ID."}, page.Messages())
     End Sub
 
@@ -138,6 +144,8 @@ Public Class GridTests
         AddExtra(page, "T", "JUICE", "2")
         AddExtra(page, "D", "EGG", "0")
         Assert.Equal({"Qty cannot be zero"}, page.Messages())
+        AddExtra(page, "D", "EGG", "one")
+        Assert.Equal({"Qty cannot be zero"}, page.Messages())
         Assert.Equal({"MILK", "JUICE"}, Col(page, Extras, "hidExtraItemCode"))
 
         Click(page, Extras, "ExtrFoodBtnEdit", 0)
@@ -162,6 +170,22 @@ Public Class GridTests
 
         Click(page, Groups, "DGimgDelete", 0)
         Assert.Empty(Col(page, Groups, "hdnDGCode"))
+
+        ' A By-Stander's group is edited in place.
+        AddGroup(page, "GEN", "B")
+        Click(page, Groups, "DGimgEdit", 0)
+        Click(page, Groups, "DietListingImagebtnAdd", fields:={"hdnFooterDietCode", "RENAL", "txt_DietType", "RENAL"})
+        Assert.Equal({"RENAL"}, Col(page, Groups, "hdnDGCode"))
+        Assert.Equal({"B"}, Col(page, Groups, "hdnDGPersonType"))
+
+        ' Without DietGroup=Y the grid takes several groups, but an edit makes no second row of a group.
+        page = Open(NewAdmission())
+        AddGroup(page, "GEN")
+        AddGroup(page, "RENAL")
+        Click(page, Groups, "DGimgEdit", 0)
+        Click(page, Groups, "DietListingImagebtnAdd", fields:={"hdnFooterDietCode", "RENAL", "txt_DietType", "RENAL"})
+        Assert.Equal({"Diet schedule already added"}, page.Messages())
+        Assert.Equal({"GEN", "RENAL"}, Col(page, Groups, "hdnDGCode"))
     End Sub
 
     <Fact>
@@ -198,6 +222,13 @@ Public Class GridTests
         Assert.Equal({"B"}, Col(page, Diets, "hdndietLPersonType"))
         Assert.Contains("By-Stander", firstRow("hdndietLItemId"))
         Assert.Equal({"P", "B"}, FooterOptions(page, Diets, "OptDiet_PersonType"))
+
+        ' By-Stander lines may repeat, and one is edited in place.
+        AddDiet(page, "B", "NORMAL", "B")
+        Click(page, Diets, "DietListingimgEdit", 1)
+        Click(page, Diets, "DietListingImagebtnAdd", fields:={"hdnFooterDietCode", "SOFT", "txt_DietType", "SOFT"})
+        Assert.Empty(page.Messages())
+        Assert.Equal({"NORMAL", "SOFT"}, Col(page, Diets, "hdndietLDietCode"))
 
         AddExtra(page, "B", "MILK", person:="B")
         Assert.Equal({"B"}, Col(page, Extras, "hidExtraPersonType"))

@@ -63,6 +63,14 @@ Public Class SaveTests
         Return Click(page, "RptrDietEntryTable", "DietListingImagebtnAdd", changes:=fields)
     End Function
 
+    ''' <summary>Adds a patient's extra-food row through the Extra Food footer's AddRow, with more fields posted.</summary>
+    Private Shared Function AddExtra(page As PageClient, item As String, supply As String, more As Dictionary(Of String, String)) As PageClient
+        Dim f = Function(id As String) Names(page, "RptrExtraDietList", id)(0)
+        Dim fields = Form(f("OptExtra_PersonType"), "P", f("hdnFooterExtraPatType"), "P", f("txt_FootersupplyTime"), supply, f("hidFooterSupplyTimeCode"), supply,
+                          f("txt_Item"), item, f("hidFooteritemCode"), item, f("txt_qty"), "1")
+        Return Click(page, "RptrExtraDietList", "ExtrFoodBtnAdd", changes:=fields.Concat(more).ToDictionary(Function(kv) kv.Key, Function(kv) kv.Value))
+    End Function
+
     Private Shared Function Save(page As PageClient, Optional fields As Dictionary(Of String, String) = Nothing) As PageClient
         Return page.Post("btSave", fields, "Save [Alt+S]")
     End Function
@@ -124,9 +132,17 @@ Public Class SaveTests
     <Fact>
     Public Sub ChangePlanBooksTheChangeDayAndTodaysRowsThenChangeDietReplacesADay()
         Dim ip = NewAdmission()
-        Book(ip, 20, 22, "NORMAL", "B")
         Dim plan = Dates(21, 21, "Sel_DietSetting", "CP", "txt_CPDate", D(23))
+        ' With nothing booked there is no plan to change.
         Dim page = AddDiet(Open(ip), "SOFT", "L", plan, addToday:="Y")
+        Shows(page, "Warning", "Cannot change plan because diet is not scheduled.")
+        Assert.Empty(Values(page, "RptrDietEntryTable", "hdndietLDietCode"))
+        AddExtra(page, "MILK", "T", plan)
+        Shows(page, "Warning", "Cannot change plan because diet is not scheduled.")
+        Assert.Empty(Values(page, "RptrExtraDietList", "hidExtraItemCode"))
+
+        Book(ip, 20, 22, "NORMAL", "B")
+        page = AddDiet(Open(ip), "SOFT", "L", plan, addToday:="Y")
         Save(page, plan)
         Shows(page, "Info", "Diet Saved Successfully")
         Assert.Equal({"20:NORMAL/Breakfast", "21:NORMAL/Breakfast", "21:SOFT/Lunch", "22:NORMAL/Breakfast", "23:SOFT/Lunch"}, Stored(ip, 20, 23))

@@ -6,9 +6,9 @@ Namespace Cylaza.Mediware.CAS.Domain
         ''' <summary>The admission's header row: patient, age, doctor, ward, room, bed, diet preference.</summary>
         Public Function GetInPatientInfo(ByVal ipNo As String) As DataTable
             Return Query("SELECT a.pt_no AS ""PatientNo"", a.ip_no AS ""InPatient_ID"", p.pt_name AS ""PatientName"", p.pt_sex AS ""Sex"", " &
-                "COALESCE(date_part('year', age(current_date, p.pt_dob))::int, 0) AS ""YearAge"", " &
-                "COALESCE(date_part('month', age(current_date, p.pt_dob))::int, 0) AS ""MonthAge"", " &
-                "COALESCE(date_part('day', age(current_date, p.pt_dob))::int, 0) AS ""DayAge"", " &
+                "date_part('year', age(current_date, p.pt_dob))::int AS ""YearAge"", " &
+                "date_part('month', age(current_date, p.pt_dob))::int AS ""MonthAge"", " &
+                "date_part('day', age(current_date, p.pt_dob))::int AS ""DayAge"", " &
                 "a.admit_date AS ""AdmitDate"", a.admit_reason AS ""AdmitReason"", o.do_name AS ""DoctorName"", a.do_code AS ""DoCode"", " &
                 "n.nsc_desc AS ""NursingStation"", r.rmc_desc AS ""RMC_DESC"", b.bed_no AS ""BedNo"", a.bed_code AS ""BedCode"", " &
                 "(SELECT h.dbc_diettype FROM diet_booking h WHERE h.ip_no = a.ip_no AND h.dbc_cancel = 'N' ORDER BY h.db_slno DESC LIMIT 1) AS ""DBC_DIETTYPE"" " &
