@@ -209,11 +209,11 @@ Partial Class NS_DietBooking
                     ' ends. A value not in dd/MM/yyyy form leaves Date.MinValue in the variable,
                     ' and that value then enters the comparison below.
                     If Sel_DietSetting.Value = "CP" Then
-                        Date.TryParseExact(txt_CPDate.Value.ToString(), "dd/MM/yyyy", CultureInfo.InvariantCulture, System.Globalization.DateTimeStyles.AdjustToUniversal, FromDateDt)
-                        Date.TryParseExact(txt_CPDate.Value.ToString(), "dd/MM/yyyy", CultureInfo.InvariantCulture, System.Globalization.DateTimeStyles.AdjustToUniversal, ToDateDt)
+                        Date.TryParseExact(txt_CPDate.Value, "dd/MM/yyyy", CultureInfo.InvariantCulture, System.Globalization.DateTimeStyles.AdjustToUniversal, FromDateDt)
+                        Date.TryParseExact(txt_CPDate.Value, "dd/MM/yyyy", CultureInfo.InvariantCulture, System.Globalization.DateTimeStyles.AdjustToUniversal, ToDateDt)
                     Else
-                        Date.TryParseExact(txt_frmDate.Value.ToString(), "dd/MM/yyyy", CultureInfo.InvariantCulture, System.Globalization.DateTimeStyles.AdjustToUniversal, FromDateDt)
-                        Date.TryParseExact(txt_toDate.Value.ToString(), "dd/MM/yyyy", CultureInfo.InvariantCulture, System.Globalization.DateTimeStyles.AdjustToUniversal, ToDateDt)
+                        Date.TryParseExact(txt_frmDate.Value, "dd/MM/yyyy", CultureInfo.InvariantCulture, System.Globalization.DateTimeStyles.AdjustToUniversal, FromDateDt)
+                        Date.TryParseExact(txt_toDate.Value, "dd/MM/yyyy", CultureInfo.InvariantCulture, System.Globalization.DateTimeStyles.AdjustToUniversal, ToDateDt)
                     End If
 
                     Dim BookFromDate As Date
@@ -255,7 +255,6 @@ Partial Class NS_DietBooking
 
                 hdnslnoitem.Value = DirectCast(objFootercontrol2.FindControl("hidFooterSerialNo"), HtmlInputHidden).Value
                 drow("ChangeTodays") = DirectCast(objFootercontrol2.FindControl("hidFooterAddToday"), HtmlInputHidden).Value
-                Dim addtoday As String = DirectCast(objFootercontrol2.FindControl("hidFooterAddToday"), HtmlInputHidden).Value
 
                 drow("DietIfBilled") = DirectCast(objFootercontrol2.FindControl("hidFooterBilled"), HtmlInputHidden).Value
                 drow("Qty") = DirectCast(objFootercontrol2.FindControl("txtItem_qty"), HtmlInputText).Value

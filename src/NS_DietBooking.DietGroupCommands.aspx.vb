@@ -29,7 +29,6 @@ Partial Class NS_DietBooking
         Dim IntItemslno As Integer
         Dim SerialIncDg As Integer = 0
         Dim index As Integer
-        Dim selchkIndex As Integer
 
         fn.RunScript(Me, "ResetDatePickers();", True)
         DtDietGroup.Columns.Add("slno")
@@ -264,8 +263,7 @@ Partial Class NS_DietBooking
 
     Private Function ChangePlan(ByVal ipno As String) As Boolean
 
-        Dim btnStatus As Boolean = True
-        ChangePlan = btnStatus
+        ChangePlan = True
 
     End Function
 

@@ -161,7 +161,7 @@ Partial Class NS_DietBooking
                         ' intReapeatSlno holds the largest ItemSlno read above, whatever the row
                         ' order. With rows 2, 5 and 1 the new row gets 6, and with an empty list
                         ' it gets 1.
-                        dtrow("ItemSlno") = CInt(intReapeatSlno + 1)
+                        dtrow("ItemSlno") = intReapeatSlno + 1
                     Else
                         GF.RunScript(Me, "ShowError('Warning','Item already added');", False)
                         CType(objhidFooterItemNo.FindControl("OptExtra_PersonType"), HtmlSelect).Focus()
@@ -224,11 +224,11 @@ Partial Class NS_DietBooking
                         ' A change of plan uses the single CP date as both start and end. If
                         ' parsing fails, TryParseExact leaves the date at Date.MinValue, and that
                         ' value is what gets compared below.
-                        Date.TryParseExact(txt_CPDate.Value.ToString, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, NewBookFromDate)
-                        Date.TryParseExact(txt_CPDate.Value.ToString, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, NewBookToDate)
+                        Date.TryParseExact(txt_CPDate.Value, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, NewBookFromDate)
+                        Date.TryParseExact(txt_CPDate.Value, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, NewBookToDate)
                     Else
-                        Date.TryParseExact(txt_frmDate.Value.ToString, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, NewBookFromDate)
-                        Date.TryParseExact(txt_toDate.Value.ToString(), "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, NewBookToDate)
+                        Date.TryParseExact(txt_frmDate.Value, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, NewBookFromDate)
+                        Date.TryParseExact(txt_toDate.Value, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, NewBookToDate)
 
                     End If
                     If dtdb.Rows.Count > 0 Then
@@ -281,7 +281,7 @@ Partial Class NS_DietBooking
                 End If
                 ' This is set after Rows.Add. dtrow is still the table's own row, so the remark
                 ' still reaches the bound data.
-                dtrow("ItemRemarks") = CType(objhidFooterItemNo.FindControl("txtItemRmrks"), HtmlInputText).Value.ToString.Trim
+                dtrow("ItemRemarks") = CType(objhidFooterItemNo.FindControl("txtItemRmrks"), HtmlInputText).Value.Trim
                 objhidFooterItemNo = Nothing
                 dtthreeDays.AcceptChanges()
                 RptrExtraDietList.DataSource = dtthreeDays

@@ -72,12 +72,12 @@ Partial Public Class NS_DietBooking
             ' the change-from-previous cell instead, so each row shows only one of the two.
             If (CType(e.Item.FindControl("hdnBilled"), HtmlInputHidden).Value = "Y") Or (CType(e.Item.FindControl("hdnBilled"), HtmlInputHidden).Value = "K") Then 'If Dietdone and billed - disable edit and add remove
 
-                colmnEdit = (CType(CType(e.Item.FindControl("EditcolhidExtra"), System.Web.UI.HtmlControls.HtmlTableCell), HtmlTableCell))
-                ColmnClose = (CType(CType(e.Item.FindControl("ClosecolhidExtra"), System.Web.UI.HtmlControls.HtmlTableCell), HtmlTableCell))
+                colmnEdit = CType(e.Item.FindControl("EditcolhidExtra"), HtmlTableCell)
+                ColmnClose = CType(e.Item.FindControl("ClosecolhidExtra"), HtmlTableCell)
                 colmnEdit.Visible = False
                 ColmnClose.Visible = False
             Else
-                hideChangefromPrevios = (CType(CType(e.Item.FindControl("hidedietentryExtracol"), System.Web.UI.HtmlControls.HtmlTableCell), HtmlTableCell))
+                hideChangefromPrevios = CType(e.Item.FindControl("hidedietentryExtracol"), HtmlTableCell)
                 hideChangefromPrevios.Visible = False
             End If
         End If
@@ -96,7 +96,6 @@ Partial Public Class NS_DietBooking
         RunScript("$('#div_stopDietBook').hide();", True)
         RunScript("$('#GoBack').hide();", True)
         RunScript("NPOStatus();", True)
-        Dim strCause As String = ""
         Dim strArgs As String() = e.CommandArgument.ToString().Trim().Split("~")
         Dim StrDietslno As String = strArgs(0)
         Dim strNPO As String = strArgs(1)
@@ -252,7 +251,6 @@ EditBooking:
                 ' "E" marks the page as editing an existing booking.
                 hdnPageState.Value = "E"
             Case "Approved"
-                Dim dietGroupBLL As New InPatDietBookingBLL
                 ' The dialog is only queued for the browser. The booking loads for editing
                 ' whatever the answer.
                 genObj.RunScript(Me, "$('#divconfirmation').text('Diet already approved. Do you want to edit?');ShowDialog();", False)
@@ -311,7 +309,6 @@ EditBooking:
             ' The patient number is checked only when none came in the request. "False" or "0"
             ' means no such patient.
             If Request("pt_no") = "" Then
-                OpNumber = ""
                 OpNumber = ObjregistrationBLL.CheckValidOpNumber(New PatientBLL().PatientNumberConvert((Txtptno.Value.Trim())))
                 If OpNumber = "False" Or OpNumber = "0" Then
                     genObj.RunScript(Me, "ShowError('Warning','No such patient.');", False)
@@ -348,8 +345,6 @@ EditBooking:
 
 
             ElseIf Sel_DietSetting.Value = "CD" And (chk_Npo.Checked = True Or chk_nofood.Checked = True) Then
-                If chk_Restart.Checked Then
-                End If
 
                 ' From normal status ("N"), NPO wins when both boxes are ticked.
                 If CheckNpoStatus() = "N" Then
@@ -440,8 +435,6 @@ EditBooking:
             ShowMessage(ex.Message + ", Change Diet Type", True)
             RunScript("$('#btSave').removeAttr('disabled');", False)
             Exit Sub
-        Finally
-
         End Try
 
     End Sub

@@ -70,14 +70,10 @@ Partial Public Class NS_DietBooking
             Dim objPtBL As New PatientBLL
             Dim objDieBL As New DiataryBLL
             Dim dtck As New DataTable
-            Dim strpNo As String = "", strpNoIP As String = "", strPid As String = "", strIpNo As String = ""
-            Dim objEditchk As DataTable
-            Dim objAdmreason As DataTable
+            Dim strpNo As String = "", strpNoIP As String = "", strIpNo As String = ""
             Dim objgencmd As New GenFunction
             Dim strDType As String = ""
-            Dim strRoomId As String
             Dim strRoom As String
-            Dim AdmitDt As Date
 
             Dim AgeVal As New Text.StringBuilder()
             If Request("pt_no") <> "" And Request("IpNo") <> "" Then
@@ -150,7 +146,6 @@ Partial Public Class NS_DietBooking
             If objDt.Rows.Count > 0 Then
 
 
-                AdmitDt = objDt.Rows(0).Item("AdmitDate")
                 divLbl_AdmitDate.InnerText = objgencmd.GetDateString(objDt.Rows(0).Item("AdmitDate"), "dd/MM/yyyy hh:mm:ss tt")
                 AgeVal.Append("<span>")
                 Dim GenderAge As String = ""
@@ -268,8 +263,8 @@ Partial Public Class NS_DietBooking
                 txt_frmDate.Disabled = True
                 txt_toDate.Disabled = True
                 txtDietStopDate.Disabled = True
-                hdntxtfrom.Value = objgen.GetDateString(Date.Now.ToString(), "dd/MM/yyyy")
-                hdntxtto.Value = objgen.GetDateString(Date.Now.ToString(), "dd/MM/yyyy")
+                hdntxtfrom.Value = objgen.GetDateString(Date.Now, "dd/MM/yyyy")
+                hdntxtto.Value = objgen.GetDateString(Date.Now, "dd/MM/yyyy")
                 Session("hoctrue") = "Y"
                 hdn_dietauto.Value = "Y"
             Else

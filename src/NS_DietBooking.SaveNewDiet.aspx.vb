@@ -50,8 +50,6 @@ Partial Class NS_DietBooking
     'Computes the true date from the local system default
     'Which might be dd/MM/yyyy OR MM/dd/yyyy
     Public Function ConvertToDate(ByVal sDate As String, ByRef dReturnDate As DateTime, Optional ByVal sDateFormat As String = "dd/MM/yyyy hh:mm:ss tt") As Boolean
-        Dim sMonth As String
-        Dim sDay As String
         Dim aParts() As String
         Try
             sDate = sDate.Replace("-", "/")
@@ -87,11 +85,9 @@ Partial Class NS_DietBooking
         Dim sDietList As New InPatDietBookingDto
         Dim FromDateTime As Date
         Dim ToDateTime As Date
-        Dim bReturnRes As Boolean
         Dim objDietBookingBo As New InPatDietBookingBLL
         Dim oGenFunction As New GenFunction
         Dim sdate As String
-        Dim sCurrentTime As String = ""
 
 #Region "Diet Details."
 
@@ -112,8 +108,8 @@ Partial Class NS_DietBooking
                 oGenFunction.ConvertToDate(hdntxtfrom.Value, FromDateTime, "dd/MM/yyyy")
                 oGenFunction.ConvertToDate(hdntxtto.Value, ToDateTime, "dd/MM/yyyy")
             Else
-                Date.TryParseExact(txt_frmDate.Value.ToString, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, FromDateTime)
-                Date.TryParseExact(txt_toDate.Value.ToString, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, ToDateTime)
+                Date.TryParseExact(txt_frmDate.Value, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, FromDateTime)
+                Date.TryParseExact(txt_toDate.Value, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, ToDateTime)
             End If
         ElseIf Request("CallFrom") = "DTDietbooking" Then
             sDietList.PatientNo = hdnptno.Value
@@ -123,15 +119,15 @@ Partial Class NS_DietBooking
                 oGenFunction.ConvertToDate(hdntxtfrom.Value, FromDateTime, "dd/MM/yyyy")
                 oGenFunction.ConvertToDate(hdntxtto.Value, ToDateTime, "dd/MM/yyyy")
             Else
-                Date.TryParseExact(txt_frmDate.Value.ToString, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, FromDateTime)
-                Date.TryParseExact(txt_toDate.Value.ToString, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, ToDateTime)
+                Date.TryParseExact(txt_frmDate.Value, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, FromDateTime)
+                Date.TryParseExact(txt_toDate.Value, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, ToDateTime)
             End If
 
         Else
             sDietList.PatientNo = Request.QueryString("Pt_No").ToString
             sDietList.InPatNo = Request.QueryString("IpNo").ToString
-            Date.TryParseExact(txt_frmDate.Value.ToString, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, FromDateTime)
-            Date.TryParseExact(txt_toDate.Value.ToString, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, ToDateTime)
+            Date.TryParseExact(txt_frmDate.Value, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, FromDateTime)
+            Date.TryParseExact(txt_toDate.Value, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, ToDateTime)
             sDietList.BookedDate = FromDateTime
             sDietList.BookedToDate = ToDateTime
             sDietList.OutLetCode = Session("OutletCode")
@@ -173,10 +169,10 @@ Partial Class NS_DietBooking
             'CPDate
             sDietList.ChangePlan = "Y"
             sDietList.DietChange = True
-            Date.TryParseExact(txt_CPDate.Value.ToString, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, FromDateTime)
-            Date.TryParseExact(txt_CPDate.Value.ToString, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, ToDateTime)
+            Date.TryParseExact(txt_CPDate.Value, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, FromDateTime)
+            Date.TryParseExact(txt_CPDate.Value, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, ToDateTime)
             Dim dCurDtdate As DateTime
-            Date.TryParseExact(txt_frmDate.Value.ToString, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, dCurDtdate)
+            Date.TryParseExact(txt_frmDate.Value, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, dCurDtdate)
             sDietList.BookedDate = FromDateTime
             sDietList.BookedToDate = ToDateTime
             sDietList.CpCurdate = dCurDtdate

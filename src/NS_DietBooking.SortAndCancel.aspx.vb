@@ -27,9 +27,8 @@ Partial Public Class NS_DietBooking
         Dim dt As New DataTable
         Dim SupplyTime As String = ""
         mdttable = New DataTable
-        Dim ItemSlnocount, slno As Integer
+        Dim ItemSlnocount As Integer
         Dim strSupplyCode As New StringBuilder
-        slno = 0
         ItemSlnocount = 0
         objGenFun.RunScript(Me, "ResetDatePickers();", True)
         With mdttable
@@ -77,7 +76,6 @@ Partial Public Class NS_DietBooking
                                 drRow("ChangeTodays") = CType(RptrDietEntryTable.Items(i).FindControl("hdnChangetodays"), HtmlInputHidden).Value
                                 drRow("DietIfBilled") = CType(RptrDietEntryTable.Items(i).FindControl("hdnBilled"), HtmlInputHidden).Value
                                 drRow("Qty") = CType(RptrDietEntryTable.Items(i).FindControl("hdnDietQty"), HtmlInputHidden).Value
-                                slno = drRow("ItemSlno")
                                 mdttable.Rows.Add(drRow)
                             End If
                         Next
@@ -111,9 +109,8 @@ Partial Public Class NS_DietBooking
         Dim dt As New DataTable
         Dim SupplyTime As String = ""
         mdttable = New DataTable
-        Dim ItemSlnocount, slno As Integer
+        Dim ItemSlnocount As Integer
         Dim strSupplyCode As New StringBuilder
-        slno = 0
         ItemSlnocount = 0
         objGenFun.RunScript(Me, "ResetDatePickers();", False)
         RunScript("DispNpo();", False)
@@ -167,7 +164,6 @@ Partial Public Class NS_DietBooking
                                 drRow("ChangeTodays") = CType(RptrExtraDietList.Items(i).FindControl("hidExtraDietAddToday"), HtmlInputHidden).Value
                                 drRow("DietIfBilled") = CType(RptrExtraDietList.Items(i).FindControl("hdnBilled"), HtmlInputHidden).Value
                                 drRow("ItemRemarks") = CType(RptrExtraDietList.Items(i).FindControl("hdnItemRmrks"), HtmlInputHidden).Value
-                                slno = drRow("ItemSlno")
                                 mdttable.Rows.Add(drRow)
                             End If
                         Next
@@ -196,7 +192,6 @@ Partial Public Class NS_DietBooking
 
     <WebMethod()> _
     Public Shared Function CancelDiet(paramData As Dictionary(Of String, String)) As String
-        Dim strResult As String = ""
         Dim objGenFun As New GenFunction
         Dim dtresult As String = "N"
         Dim DbDate As Date
@@ -237,7 +232,6 @@ Partial Public Class NS_DietBooking
     End Sub
 
     Private Function ValidateDietgroup(Optional dgroup As String = "N", Optional type As String = "N", Optional extra As String = "N", Optional DietType As String = "P", Optional Slno As Integer = 0) As Integer
-        Dim objGen As New GenFunction
         Dim dietcount As Integer
         Dim entrytablecount, extralistcount As Integer
         entrytablecount = 0

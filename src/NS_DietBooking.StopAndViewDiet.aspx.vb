@@ -24,7 +24,6 @@ Partial Public Class NS_DietBooking
         Try
             For i As Integer = 0 To RptrDietBook.Items.Count - 1
                 Dim DietBookingDTO As New Cylaza.Mediware.CAS.Core.InPatDietBookingDto
-                Dim hdnDietDate As New HtmlInputHidden
                 StatusValue = CType(RptrDietBook.Items(i).FindControl("hdnStatusValue"), HtmlInputHidden).Value
                 Dim stat As HtmlInputCheckBox = DirectCast(RptrDietBook.Items(i).FindControl("chkDietStatus"), HtmlInputCheckBox)
 
@@ -44,7 +43,6 @@ Partial Public Class NS_DietBooking
 
             For j As Integer = 0 To RptrDietBookExtra.Items.Count - 1
                 Dim DietBookingDTO As New Cylaza.Mediware.CAS.Core.InPatDietBookingDto
-                Dim hdnDietDate As New HtmlInputHidden
                 StatusValue = CType(RptrDietBookExtra.Items(j).FindControl("hdnExtraStatusValue"), HtmlInputHidden).Value
                 Dim stat As HtmlInputCheckBox = DirectCast(RptrDietBookExtra.Items(j).FindControl("chkDietExtraStatus"), HtmlInputCheckBox)
 
@@ -74,7 +72,7 @@ Partial Public Class NS_DietBooking
                     ' For module DT the inpatient number comes from the hidden field rather than
                     ' the query string.
                     If Request("Cmodule") = "DT" Then
-                        Changestatus = InPatDietBookingBLLObj.StopDietBooked(DietBookingDTOlist, hdnipno.Value.ToString, lastDietDate, Nothing, Nothing, "")
+                        Changestatus = InPatDietBookingBLLObj.StopDietBooked(DietBookingDTOlist, hdnipno.Value, lastDietDate, Nothing, Nothing, "")
                     Else
                         Changestatus = InPatDietBookingBLLObj.StopDietBooked(DietBookingDTOlist, Request.QueryString.Item("IpNo").ToString, lastDietDate, Nothing, Nothing, "")
                     End If
@@ -87,7 +85,7 @@ Partial Public Class NS_DietBooking
                     GenFunctionObj.ConvertToDate(txtStopTo.Value, toDate, "dd/MM/yyyy")
 
                     If Request("Cmodule") = "DT" Then
-                        Changestatus = InPatDietBookingBLLObj.StopDietBooked(DietBookingDTOlist, hdnipno.Value.ToString, Nothing, frmDate, toDate, "")
+                        Changestatus = InPatDietBookingBLLObj.StopDietBooked(DietBookingDTOlist, hdnipno.Value, Nothing, frmDate, toDate, "")
                     ElseIf Request("CallFrom") = "DRL" Then
                         Changestatus = InPatDietBookingBLLObj.StopDietBooked(DietBookingDTOlist, Request.QueryString.Item("IpNo").ToString, Nothing, frmDate, toDate, Request("reqid"))
                         ' On this path this message is registered in addition to the one chosen
@@ -158,7 +156,6 @@ Partial Public Class NS_DietBooking
     End Sub
 
     Protected Sub stopDietList_ServerClick(sender As Object, e As EventArgs) Handles stopDietList.ServerClick
-        Dim Genfunc As New GenFunction
         ' The visible panel is switched to match the stop mode before the list is reloaded with
         ' that mode's dates.
         If hdn_dietauto.Value = "Y" Then
@@ -215,7 +212,6 @@ Partial Public Class NS_DietBooking
         Dim sdate As Date
         Dim EDate As Date
 
-        Dim DietDateVal As String = ""
         Dim InPatDietBookingBLLObj As New Cylaza.Mediware.CAS.Domain.InPatDietBookingBLL
         Dim InPatDietBookingDTOObj As New Cylaza.Mediware.CAS.Core.InPatDietBookingDto
         Dim Dattable As DataTable = New DataTable
@@ -253,12 +249,12 @@ Partial Public Class NS_DietBooking
                 GenfncObj.ConvertToDate(hdntxtto.Value, EDate, "dd/MM/yyyy")
 
             Else
-                DateTime.TryParseExact(txt_frmDate.Value.ToString(),
+                DateTime.TryParseExact(txt_frmDate.Value,
                    "dd/MM/yyyy",
                    CultureInfo.InvariantCulture,
                    DateTimeStyles.AdjustToUniversal,
                    sdate)
-                DateTime.TryParseExact(txt_toDate.Value.ToString(),
+                DateTime.TryParseExact(txt_toDate.Value,
                    "dd/MM/yyyy",
                    CultureInfo.InvariantCulture,
                    DateTimeStyles.AdjustToUniversal,

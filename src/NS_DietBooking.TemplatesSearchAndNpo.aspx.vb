@@ -328,14 +328,11 @@ Partial Public Class NS_DietBooking
     End Sub
     Private Function CheckNpoStatus() As String
         Dim objbllPrs As New InPatDietBookingBLL()
-        Dim genFn As New GenFunction
         Dim RtDetails As DataTable
         Dim FoodstatusNpo As String
         Dim NpoRestartStatus As String
-        Dim RestartStatus As String
         FoodstatusNpo = "N"
         NpoRestartStatus = "N"
-        RestartStatus = "N"
 
         ' The status defaults to "N" when there is no IP number, no stored row, or a DBNull
         ' column.

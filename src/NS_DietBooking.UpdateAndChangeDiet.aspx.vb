@@ -45,25 +45,25 @@ Partial Class NS_DietBooking
         Dim _curentToDate As DateTime
         Try
             Dim Format_IP As String = "dd/MM/yyyy"
-            Date.TryParseExact(txt_toDate.Value.ToString, Format_IP, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, _curentToDate)
+            Date.TryParseExact(txt_toDate.Value, Format_IP, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, _curentToDate)
 
             If Request("pt_no") <> "" And Request("IpNo") <> "" Then
 
                 objDietBookingDto.PatientNo = Request("pt_no").ToString()
                 objDietBookingDto.InPatNo = Request("IpNo").ToString()
-                Date.TryParseExact(txt_frmDate.Value.ToString, Format_IP, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, _currentDate)
-                Date.TryParseExact(txt_toDate.Value.ToString, Format_IP, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, _curentToDate)
+                Date.TryParseExact(txt_frmDate.Value, Format_IP, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, _currentDate)
+                Date.TryParseExact(txt_toDate.Value, Format_IP, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, _curentToDate)
 
 
             ElseIf Request("CallFrom") = "DTDietbooking" Then
                 objDietBookingDto.PatientNo = hdnptno.Value
                 objDietBookingDto.InPatNo = hdnipno.Value
-                Date.TryParseExact(txt_frmDate.Value.ToString, Format_IP, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, _currentDate)
+                Date.TryParseExact(txt_frmDate.Value, Format_IP, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, _currentDate)
             Else
                 objDietBookingDto.PatientNo = Request.QueryString("Pt_No").ToString()
                 objDietBookingDto.InPatNo = Request.QueryString("IpNo").ToString()
-                Date.TryParseExact(hdntxtfrom.Value.ToString, Format_IP, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, _currentDate)
-                Date.TryParseExact(hdntxtto.Value.ToString, Format_IP, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, _curentToDate)
+                Date.TryParseExact(hdntxtfrom.Value, Format_IP, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, _currentDate)
+                Date.TryParseExact(hdntxtto.Value, Format_IP, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, _curentToDate)
             End If
 
             objDietBookingDto.BookedDate = _currentDate
@@ -114,10 +114,10 @@ Partial Class NS_DietBooking
             If Sel_DietSetting.Value = "CP" Then
                 objDietBookingDto.ChangePlan = "Y"
                 objDietBookingDto.DietChange = True
-                Date.TryParseExact(txt_CPDate.Value.ToString, Format_IP, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, _currentDate)
-                Date.TryParseExact(txt_CPDate.Value.ToString, Format_IP, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, _curentToDate)
+                Date.TryParseExact(txt_CPDate.Value, Format_IP, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, _currentDate)
+                Date.TryParseExact(txt_CPDate.Value, Format_IP, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, _curentToDate)
 
-                Date.TryParseExact(txt_frmDate.Value.ToString, Format_IP, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, _currentDateCP)
+                Date.TryParseExact(txt_frmDate.Value, Format_IP, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, _currentDateCP)
                 objDietBookingDto.BookedDate = _currentDate
                 objDietBookingDto.BookedToDate = _curentToDate
                 objDietBookingDto.CpCurdate = _currentDateCP
@@ -378,8 +378,8 @@ Partial Class NS_DietBooking
                     objDietBookingDto.BookedDate = _currentDate
                     objDietBookingDto.BookedToDate = _curentToDate
                 Else
-                    Date.TryParseExact(txt_frmDate.Value.ToString, Format_IP, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, _currentDate)
-                    Date.TryParseExact(txt_toDate.Value.ToString, Format_IP, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, _curentToDate)
+                    Date.TryParseExact(txt_frmDate.Value, Format_IP, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, _currentDate)
+                    Date.TryParseExact(txt_toDate.Value, Format_IP, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, _curentToDate)
                     objDietBookingDto.BookedDate = _currentDate
                     objDietBookingDto.BookedToDate = _curentToDate
                 End If
@@ -394,8 +394,8 @@ Partial Class NS_DietBooking
                     objDietBookingDto.BookedDate = _currentDate
                     objDietBookingDto.BookedToDate = _curentToDate
                 Else
-                    Date.TryParseExact(txt_frmDate.Value.ToString, Format_IP, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, _currentDate)
-                    Date.TryParseExact(txt_toDate.Value.ToString, Format_IP, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, _curentToDate)
+                    Date.TryParseExact(txt_frmDate.Value, Format_IP, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, _currentDate)
+                    Date.TryParseExact(txt_toDate.Value, Format_IP, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, _curentToDate)
                     objDietBookingDto.BookedDate = _currentDate
                     objDietBookingDto.BookedToDate = _curentToDate
                 End If
@@ -408,8 +408,8 @@ Partial Class NS_DietBooking
             Else
                 objDietBookingDto.PatientNo = Request.QueryString("Pt_No").ToString()
                 objDietBookingDto.InPatNo = Request.QueryString("IpNo").ToString()
-                Date.TryParseExact(txt_frmDate.Value.ToString, Format_IP, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, _currentDate)
-                Date.TryParseExact(txt_toDate.Value.ToString, Format_IP, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, _curentToDate)
+                Date.TryParseExact(txt_frmDate.Value, Format_IP, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, _currentDate)
+                Date.TryParseExact(txt_toDate.Value, Format_IP, System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, _curentToDate)
                 objDietBookingDto.BookedDate = _currentDate
                 objDietBookingDto.BookedToDate = _curentToDate
                 objDietBookingDto.OutLetCode = Session("OutletCode")
