@@ -167,7 +167,7 @@ Partial Class NS_DietBooking
 
                 Dim FromDateDt As DateTime
                 Dim ToDateDt As DateTime
-                Dim Dtdate As New DataTable
+                Dim dtBooked As New DataTable
                 Dim objIpDietBook As New Cylaza.Mediware.CAS.Domain.InPatDietBookingBLL()
                 Dim CriteriaDto As New Cylaza.Mediware.CAS.Core.InPatDietBookingDto()
                 Dim PersonType As String
@@ -201,10 +201,10 @@ Partial Class NS_DietBooking
                     CriteriaDto.InPatNo = Request.QueryString("IpNo").ToString()
                 End If
 
-                Dtdate = objIpDietBook.getDietBookedSummary(CriteriaDto, PersonType)
+                dtBooked = objIpDietBook.getDietBookedSummary(CriteriaDto, PersonType)
 
                 ' With no booking, only a change of plan is checked: it needs a booking to change.
-                If Dtdate.Rows.Count > 0 Or Sel_DietSetting.Value = "CP" Then
+                If dtBooked.Rows.Count > 0 Or Sel_DietSetting.Value = "CP" Then
                     ' Change plan ("CP") checks a single date, so txt_CPDate is used for both
                     ' ends. A value not in dd/MM/yyyy form leaves Date.MinValue in the variable,
                     ' and that value then enters the comparison below.
@@ -218,8 +218,8 @@ Partial Class NS_DietBooking
 
                     Dim BookFromDate As Date
                     Dim BookToDate As Date
-                    If Dtdate.Rows.Count > 0 Then
-                        For Each row As DataRow In Dtdate.Rows
+                    If dtBooked.Rows.Count > 0 Then
+                        For Each row As DataRow In dtBooked.Rows
                             BookFromDate = row.Item("BookedFromDate")
                             BookToDate = row.Item("BookedToDate")
 

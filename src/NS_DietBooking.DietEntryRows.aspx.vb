@@ -9,7 +9,7 @@ Partial Class NS_DietBooking
     Inherits System.Web.UI.Page
 
     Protected Sub RptrDietEntryTable_ItemDataBound(sender As Object, e As System.Web.UI.WebControls.RepeaterItemEventArgs) Handles RptrDietEntryTable.ItemDataBound
-        Dim objGenfn1 As GenFunction
+        Dim objGenfn As GenFunction
         ' Only data rows have these hidden fields, so header and footer items are skipped.
         If (e.Item.ItemType = ListItemType.Item Or e.Item.ItemType = ListItemType.AlternatingItem) Then
             If CType(e.Item.FindControl("hdndietLItemCancel"), HtmlInputHidden).Value = "C" Then
@@ -31,14 +31,14 @@ Partial Class NS_DietBooking
                 Editcolhid.Visible = False
                 Closecolhid.Visible = False
             Else
-                Dim DsblDietEntryCheckBox As HtmlTableCell = CType(e.Item.FindControl("hidedietentrycol"), HtmlTableCell)
-                DsblDietEntryCheckBox.Visible = False
+                Dim hideDietEntryCol As HtmlTableCell = CType(e.Item.FindControl("hidedietentrycol"), HtmlTableCell)
+                hideDietEntryCol.Visible = False
             End If
         End If
         ' This sits outside the item-type check, so the reset script is requested once for every
         ' repeater item, including header and footer.
-        objGenfn1 = New GenFunction
-        objGenfn1.RunScript(Me, "dietRepeaterControlReset();", False)
+        objGenfn = New GenFunction
+        objGenfn.RunScript(Me, "dietRepeaterControlReset();", False)
     End Sub
 
 End Class

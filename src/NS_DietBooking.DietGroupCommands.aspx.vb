@@ -156,23 +156,23 @@ Partial Class NS_DietBooking
                     End If
                 End If
                 hdneditmode.Value = "E"
-                Dim oDataGridItem As Integer
+                Dim editIndex As Integer
                 With RptDietGroup
                     DtDietGroup.Clear()
-                    For oDataGridItem = 0 To RptDietGroup.Items.Count - 1
+                    For editIndex = 0 To RptDietGroup.Items.Count - 1
                         ' The row whose ItemSlno equals the command argument is copied into the
                         ' footer. The list itself does not change until AddRow writes the footer
                         ' back.
-                        If e.CommandArgument = CType(.Items(oDataGridItem).FindControl("hdnDGSlno"), HtmlInputHidden).Value Then
+                        If e.CommandArgument = CType(.Items(editIndex).FindControl("hdnDGSlno"), HtmlInputHidden).Value Then
                             With RptDietGroup.Controls(RptDietGroup.Controls.Count - 1).Controls(0)
-                                CType(.FindControl("hidFootItemSlno"), HtmlInputHidden).Value = CType(RptDietGroup.Items(oDataGridItem).FindControl("hdnDGSlno"), HtmlInputHidden).Value
-                                CType(.FindControl("hidFooterSerialNo"), HtmlInputHidden).Value = CType(RptDietGroup.Items(oDataGridItem).FindControl("hdnDGSerialNo"), HtmlInputHidden).Value
-                                CType(.FindControl("OptDiet_PersonType"), HtmlSelect).Value = CType(RptDietGroup.Items(oDataGridItem).FindControl("hdnDGPersonType"), HtmlInputHidden).Value
-                                CType(.FindControl("hdnFooterPersonType"), HtmlInputHidden).Value = CType(RptDietGroup.Items(oDataGridItem).FindControl("hdnDGPersonType"), HtmlInputHidden).Value
-                                CType(.FindControl("txt_DietType"), HtmlInputText).Value = CType(RptDietGroup.Items(oDataGridItem).FindControl("hdnDGDesc"), HtmlInputHidden).Value
-                                CType(.FindControl("hdnFooterDietCode"), HtmlInputHidden).Value = CType(RptDietGroup.Items(oDataGridItem).FindControl("hdnDGCode"), HtmlInputHidden).Value
-                                CType(.FindControl("hidFooterDietOrder"), HtmlInputHidden).Value = CType(RptDietGroup.Items(oDataGridItem).FindControl("hdnDGOrder"), HtmlInputHidden).Value
-                                hdnslnoitem.Value = CType(RptDietGroup.Items(oDataGridItem).FindControl("hdnDGSerialNo"), HtmlInputHidden).Value
+                                CType(.FindControl("hidFootItemSlno"), HtmlInputHidden).Value = CType(RptDietGroup.Items(editIndex).FindControl("hdnDGSlno"), HtmlInputHidden).Value
+                                CType(.FindControl("hidFooterSerialNo"), HtmlInputHidden).Value = CType(RptDietGroup.Items(editIndex).FindControl("hdnDGSerialNo"), HtmlInputHidden).Value
+                                CType(.FindControl("OptDiet_PersonType"), HtmlSelect).Value = CType(RptDietGroup.Items(editIndex).FindControl("hdnDGPersonType"), HtmlInputHidden).Value
+                                CType(.FindControl("hdnFooterPersonType"), HtmlInputHidden).Value = CType(RptDietGroup.Items(editIndex).FindControl("hdnDGPersonType"), HtmlInputHidden).Value
+                                CType(.FindControl("txt_DietType"), HtmlInputText).Value = CType(RptDietGroup.Items(editIndex).FindControl("hdnDGDesc"), HtmlInputHidden).Value
+                                CType(.FindControl("hdnFooterDietCode"), HtmlInputHidden).Value = CType(RptDietGroup.Items(editIndex).FindControl("hdnDGCode"), HtmlInputHidden).Value
+                                CType(.FindControl("hidFooterDietOrder"), HtmlInputHidden).Value = CType(RptDietGroup.Items(editIndex).FindControl("hdnDGOrder"), HtmlInputHidden).Value
+                                hdnslnoitem.Value = CType(RptDietGroup.Items(editIndex).FindControl("hdnDGSerialNo"), HtmlInputHidden).Value
                             End With
                         End If
                     Next
@@ -199,20 +199,20 @@ Partial Class NS_DietBooking
                         End If
                     End If
                 End If
-                Dim oDataGridDeleteItem As Integer
+                Dim deleteIndex As Integer
                 With RptDietGroup
                     DtDietGroup.Clear()
-                    For oDataGridDeleteItem = 0 To RptDietGroup.Items.Count - 1
+                    For deleteIndex = 0 To RptDietGroup.Items.Count - 1
                         NewDRDg = DtDietGroup.NewRow()
                         SerialIncDg = SerialIncDg + 1
                         NewDRDg("slno") = SerialIncDg
-                        NewDRDg("ItemSlno") = CType(.Items(oDataGridDeleteItem).FindControl("hdnDGSlno"), HtmlInputHidden).Value
-                        NewDRDg("DbSerialNo") = CType(.Items(oDataGridDeleteItem).FindControl("hdnDGSerialNo"), HtmlInputHidden).Value
-                        NewDRDg("PersonType") = CType(.Items(oDataGridDeleteItem).FindControl("hdnDGPersonType"), HtmlInputHidden).Value
-                        NewDRDg("DgDesc") = CType(.Items(oDataGridDeleteItem).FindControl("hdnDGDesc"), HtmlInputHidden).Value
-                        NewDRDg("DgCode") = CType(.Items(oDataGridDeleteItem).FindControl("hdnDGCode"), HtmlInputHidden).Value
-                        NewDRDg("DgOrder") = CType(.Items(oDataGridDeleteItem).FindControl("hdnDGOrder"), HtmlInputHidden).Value
-                        NewDRDg("ItemCancel") = CType(.Items(oDataGridDeleteItem).FindControl("hdnDGItemCancel"), HtmlInputHidden).Value
+                        NewDRDg("ItemSlno") = CType(.Items(deleteIndex).FindControl("hdnDGSlno"), HtmlInputHidden).Value
+                        NewDRDg("DbSerialNo") = CType(.Items(deleteIndex).FindControl("hdnDGSerialNo"), HtmlInputHidden).Value
+                        NewDRDg("PersonType") = CType(.Items(deleteIndex).FindControl("hdnDGPersonType"), HtmlInputHidden).Value
+                        NewDRDg("DgDesc") = CType(.Items(deleteIndex).FindControl("hdnDGDesc"), HtmlInputHidden).Value
+                        NewDRDg("DgCode") = CType(.Items(deleteIndex).FindControl("hdnDGCode"), HtmlInputHidden).Value
+                        NewDRDg("DgOrder") = CType(.Items(deleteIndex).FindControl("hdnDGOrder"), HtmlInputHidden).Value
+                        NewDRDg("ItemCancel") = CType(.Items(deleteIndex).FindControl("hdnDGItemCancel"), HtmlInputHidden).Value
                         IntItemslno = NewDRDg("ItemSlno")
                         DtDietGroup.Rows.Add(NewDRDg)
                     Next

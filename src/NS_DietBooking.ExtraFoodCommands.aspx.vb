@@ -24,8 +24,7 @@ Partial Class NS_DietBooking
     Protected Sub RptrExtraDietList_ItemCommand(source As Object, e As System.Web.UI.WebControls.RepeaterCommandEventArgs) Handles RptrExtraDietList.ItemCommand
         Dim GF As New GenFunction
         RunScript("$('#div_stopDietBook').hide();", True)
-        'check drop down of days
-        Dim dtthreeDays As New DataTable
+        Dim dtExtraDietList As New DataTable
         Dim intslno As Integer = 0
         Dim intReapeatSlno As Integer = 0
         Dim ObjBkng As New InPatDietBookingBLL
@@ -37,49 +36,48 @@ Partial Class NS_DietBooking
         RunScript("NPOStatus();", False)
         ' Columns added by name only are String columns, so ItemSlno, Qty and the flags are held
         ' as text, and the Select filters compare them as quoted strings.
-        dtthreeDays.Columns.Add("slno")
-        dtthreeDays.Columns.Add("ItemSlno")
-        dtthreeDays.Columns.Add("DbSerialNo")
-        dtthreeDays.Columns.Add("PersonType")
-        dtthreeDays.Columns.Add("ItemName")
-        dtthreeDays.Columns.Add("ItemCode")
-        dtthreeDays.Columns.Add("Qty")
-        dtthreeDays.Columns.Add("Suplytime")
-        dtthreeDays.Columns.Add("SuplyCode")
-        dtthreeDays.Columns.Add("charge")
-        dtthreeDays.Columns.Add("ItemCancel")
-        dtthreeDays.Columns.Add("DietOrder")
-        dtthreeDays.Columns.Add("ChangeTodays")
-        dtthreeDays.Columns.Add("DietIfBilled")
-        dtthreeDays.Columns.Add("ItemRemarks")
-        'check drop down of days ends
+        dtExtraDietList.Columns.Add("slno")
+        dtExtraDietList.Columns.Add("ItemSlno")
+        dtExtraDietList.Columns.Add("DbSerialNo")
+        dtExtraDietList.Columns.Add("PersonType")
+        dtExtraDietList.Columns.Add("ItemName")
+        dtExtraDietList.Columns.Add("ItemCode")
+        dtExtraDietList.Columns.Add("Qty")
+        dtExtraDietList.Columns.Add("Suplytime")
+        dtExtraDietList.Columns.Add("SuplyCode")
+        dtExtraDietList.Columns.Add("charge")
+        dtExtraDietList.Columns.Add("ItemCancel")
+        dtExtraDietList.Columns.Add("DietOrder")
+        dtExtraDietList.Columns.Add("ChangeTodays")
+        dtExtraDietList.Columns.Add("DietIfBilled")
+        dtExtraDietList.Columns.Add("ItemRemarks")
         AccordionState.Value = 2
         Select Case e.CommandName
             Case "AddRow"
                 RunScript("NPOStatus();", False)
-                Dim SessCtrl As Control = RptrExtraDietList.Controls(RptrExtraDietList.Controls.Count - 1).Controls(0)
-                If CType(SessCtrl.FindControl("hidFooterSupplyTimeCode"), HtmlInputHidden).Value = "" Then
+                Dim FooterCtrl As Control = RptrExtraDietList.Controls(RptrExtraDietList.Controls.Count - 1).Controls(0)
+                If CType(FooterCtrl.FindControl("hidFooterSupplyTimeCode"), HtmlInputHidden).Value = "" Then
                     GF.RunScript(Me, "ShowError('Warning','Supply Time cannot be blank');", False)
                     GF.RunScript(Me, "ExtraDietRepeaterControlReset();", False)
                     GF.RunScript(Me, "ResetDatePickers();", True)
 
                     AccordionState.Value = 2
-                    CType(SessCtrl.FindControl("txt_FootersupplyTime"), HtmlInputText).Focus()
+                    CType(FooterCtrl.FindControl("txt_FootersupplyTime"), HtmlInputText).Focus()
                     Exit Sub
                 End If
-                If CType(SessCtrl.FindControl("hidFooteritemCode"), HtmlInputHidden).Value = "" Then
+                If CType(FooterCtrl.FindControl("hidFooteritemCode"), HtmlInputHidden).Value = "" Then
                     GF.RunScript(Me, "ShowError('Warning','Item Type cannot be blank');", False)
                     GF.RunScript(Me, "ExtraDietRepeaterControlReset();", False)
                     GF.RunScript(Me, "ResetDatePickers();", True)
                     AccordionState.Value = 2
-                    CType(SessCtrl.FindControl("txt_Item"), HtmlInputText).Focus()
+                    CType(FooterCtrl.FindControl("txt_Item"), HtmlInputText).Focus()
                     Exit Sub
                 End If
                 ' Each failed check shows a warning, focuses the field and exits before any row is
                 ' read, so nothing in the list changes.
-                If CType(SessCtrl.FindControl("txt_qty"), HtmlInputText).Value.Length = 0 Then
+                If CType(FooterCtrl.FindControl("txt_qty"), HtmlInputText).Value.Length = 0 Then
                     GF.RunScript(Me, "ShowError('Warning','Qty cannot be blank');", False)
-                    CType(SessCtrl.FindControl("txt_qty"), HtmlInputText).Focus()
+                    CType(FooterCtrl.FindControl("txt_qty"), HtmlInputText).Focus()
                     GF.RunScript(Me, "ExtraDietRepeaterControlReset();", False)
                     AccordionState.Value = 2
                     GF.RunScript(Me, "ResetDatePickers();", True)
@@ -87,24 +85,24 @@ Partial Class NS_DietBooking
                 Else
                     ' Val reads the number the text starts with, so "0", "00", "0.0" and text that
                     ' is not a number are all refused.
-                    If Val(CType(SessCtrl.FindControl("txt_qty"), HtmlInputText).Value) = 0 Then
+                    If Val(CType(FooterCtrl.FindControl("txt_qty"), HtmlInputText).Value) = 0 Then
                         GF.RunScript(Me, "ShowError('Warning','Qty cannot be zero');", False)
-                        CType(SessCtrl.FindControl("txt_qty"), HtmlInputText).Focus()
+                        CType(FooterCtrl.FindControl("txt_qty"), HtmlInputText).Focus()
                         GF.RunScript(Me, "ExtraDietRepeaterControlReset();", False)
 
                         GF.RunScript(Me, "ResetDatePickers();", True)
                         Exit Sub
                     End If
                 End If
-                SessCtrl = Nothing
+                FooterCtrl = Nothing
                 With RptrExtraDietList
-                    dtthreeDays.Clear()
+                    dtExtraDietList.Clear()
                     ' The repeater keeps no data source across postbacks, so the list is rebuilt
                     ' from each row's hidden fields, and slno is renumbered from 1 on every
                     ' rebuild. Items holds only data rows, which is why the footer is reached
                     ' through Controls instead.
                     For i As Integer = 0 To RptrExtraDietList.Items.Count - 1
-                        dtrow = dtthreeDays.NewRow()
+                        dtrow = dtExtraDietList.NewRow()
                         intslno = intslno + 1
                         dtrow("slno") = intslno
                         dtrow("ItemSlno") = CType(.Items(i).FindControl("hidExtraItemSlno"), HtmlInputHidden).Value
@@ -122,15 +120,15 @@ Partial Class NS_DietBooking
                         dtrow("DietIfBilled") = CType(.Items(i).FindControl("hdnBilled"), HtmlInputHidden).Value
                         dtrow("ItemRemarks") = CType(.Items(i).FindControl("hdnItemRmrks"), HtmlInputHidden).Value
                         intReapeatSlno = Math.Max(intReapeatSlno, CInt(dtrow("ItemSlno")))
-                        dtthreeDays.Rows.Add(dtrow)
+                        dtExtraDietList.Rows.Add(dtrow)
                     Next
                 End With
                 ' dtTmp holds every row except the one being edited, so the duplicate check for an
                 ' edit does not match the row against its own earlier values.
-                Dim dtTmp As DataTable = dtthreeDays.Clone
-                Dim objhidFooterItemNo As Control = RptrExtraDietList.Controls(RptrExtraDietList.Controls.Count - 1).Controls(0)
-                For Each Row As DataRow In dtthreeDays.Rows
-                    If Row("ItemSlno") <> CType(objhidFooterItemNo.FindControl("hidFooterItemNo"), HtmlInputHidden).Value Then
+                Dim dtTmp As DataTable = dtExtraDietList.Clone
+                Dim objFooterCtrl As Control = RptrExtraDietList.Controls(RptrExtraDietList.Controls.Count - 1).Controls(0)
+                For Each Row As DataRow In dtExtraDietList.Rows
+                    If Row("ItemSlno") <> CType(objFooterCtrl.FindControl("hidFooterItemNo"), HtmlInputHidden).Value Then
                         dtTmp.ImportRow(Row)
                     End If
                 Next
@@ -139,23 +137,23 @@ Partial Class NS_DietBooking
                 ' edited. EditRow copies the row's ItemSlno into hidFooterItemNo, and ClearTxt
                 ' blanks it. Here dtrow points at the row already in the table, so the assignments
                 ' below update it in place and do not add a new row.
-                If dtthreeDays.Select("ItemSlno='" & CType(objhidFooterItemNo.FindControl("hidFooterItemNo"), HtmlInputHidden).Value & "'").Count Then
+                If dtExtraDietList.Select("ItemSlno='" & CType(objFooterCtrl.FindControl("hidFooterItemNo"), HtmlInputHidden).Value & "'").Count Then
                     ' A duplicate is the same person type, item code and supply code among rows
                     ' that are not cancelled. Rows marked 'C' are ignored, so a deleted item can
                     ' be added again.
-                    If dtTmp.Select("PersonType='" & CType(objhidFooterItemNo.FindControl("hdnFooterExtraPatType"), HtmlInputHidden).Value & "' AND ItemCode='" & CType(objhidFooterItemNo.FindControl("hidFooteritemCode"), HtmlInputHidden).Value & "' AND SuplyCode='" & CType(objhidFooterItemNo.FindControl("hidFooterSupplyTimeCode"), HtmlInputHidden).Value & "' AND ItemCancel <> 'C' ").Count = 0 Then
-                        dtrow = dtthreeDays.Select("ItemSlno='" & CType(objhidFooterItemNo.FindControl("hidFooterItemNo"), HtmlInputHidden).Value & "'").FirstOrDefault
+                    If dtTmp.Select("PersonType='" & CType(objFooterCtrl.FindControl("hdnFooterExtraPatType"), HtmlInputHidden).Value & "' AND ItemCode='" & CType(objFooterCtrl.FindControl("hidFooteritemCode"), HtmlInputHidden).Value & "' AND SuplyCode='" & CType(objFooterCtrl.FindControl("hidFooterSupplyTimeCode"), HtmlInputHidden).Value & "' AND ItemCancel <> 'C' ").Count = 0 Then
+                        dtrow = dtExtraDietList.Select("ItemSlno='" & CType(objFooterCtrl.FindControl("hidFooterItemNo"), HtmlInputHidden).Value & "'").FirstOrDefault
                     Else
                         GF.RunScript(Me, "ShowError('Warning','Item already added');", False)
-                        CType(objhidFooterItemNo.FindControl("OptExtra_PersonType"), HtmlSelect).Focus()
+                        CType(objFooterCtrl.FindControl("OptExtra_PersonType"), HtmlSelect).Focus()
 
                         GF.RunScript(Me, "ExtraDietRepeaterControlReset();", False)
 
                         Exit Sub
                     End If
                 Else
-                    If dtthreeDays.Select("PersonType='" & CType(objhidFooterItemNo.FindControl("hdnFooterExtraPatType"), HtmlInputHidden).Value & "' AND ItemCode='" & CType(objhidFooterItemNo.FindControl("hidFooteritemCode"), HtmlInputHidden).Value & "' AND SuplyCode='" & CType(objhidFooterItemNo.FindControl("hidFooterSupplyTimeCode"), HtmlInputHidden).Value & "' AND ItemCancel <> 'C' ").Count = 0 Then
-                        dtrow = dtthreeDays.NewRow
+                    If dtExtraDietList.Select("PersonType='" & CType(objFooterCtrl.FindControl("hdnFooterExtraPatType"), HtmlInputHidden).Value & "' AND ItemCode='" & CType(objFooterCtrl.FindControl("hidFooteritemCode"), HtmlInputHidden).Value & "' AND SuplyCode='" & CType(objFooterCtrl.FindControl("hidFooterSupplyTimeCode"), HtmlInputHidden).Value & "' AND ItemCancel <> 'C' ").Count = 0 Then
+                        dtrow = dtExtraDietList.NewRow
                         intslno = intslno + 1
                         dtrow("slNo") = intslno
                         ' intReapeatSlno holds the largest ItemSlno read above, whatever the row
@@ -164,7 +162,7 @@ Partial Class NS_DietBooking
                         dtrow("ItemSlno") = intReapeatSlno + 1
                     Else
                         GF.RunScript(Me, "ShowError('Warning','Item already added');", False)
-                        CType(objhidFooterItemNo.FindControl("OptExtra_PersonType"), HtmlSelect).Focus()
+                        CType(objFooterCtrl.FindControl("OptExtra_PersonType"), HtmlSelect).Focus()
                         GF.RunScript(Me, "ExtraDietRepeaterControlReset();", False)
 
                         Exit Sub
@@ -175,8 +173,8 @@ Partial Class NS_DietBooking
                 Dim dtdb As New DataTable
                 Dim ObjIpBook As New InPatDietBookingBLL
                 Dim ObjdietBookDto As New InPatDietBookingDto
-                Dim PatType1 As String
-                PatType1 = CType(objhidFooterItemNo.FindControl("OptExtra_PersonType"), HtmlSelect).Value
+                Dim PersonType As String
+                PersonType = CType(objFooterCtrl.FindControl("OptExtra_PersonType"), HtmlSelect).Value
 
                 ' Page state "I" books with no serial number. "E" takes the serial in hdnEditSlNo
                 ' and falls back to the first listed row's DbSerialNo. Any other state leaves
@@ -210,7 +208,7 @@ Partial Class NS_DietBooking
                 End If
 
                 'check time
-                dtdb = ObjIpBook.getDietBookedSummary(ObjdietBookDto, PatType1)
+                dtdb = ObjIpBook.getDietBookedSummary(ObjdietBookDto, PersonType)
 
                 Dim DBookFromDate As Date
                 Dim DBookTODate As Date
@@ -253,18 +251,18 @@ Partial Class NS_DietBooking
                         End If
                     End If
                 End If
-                dtrow("DbSerialNo") = CType(objhidFooterItemNo.FindControl("hidExtraDBSerialNo"), HtmlInputHidden).Value
-                dtrow("PersonType") = CType(objhidFooterItemNo.FindControl("OptExtra_PersonType"), HtmlSelect).Value
-                dtrow("ItemName") = CType(objhidFooterItemNo.FindControl("txt_Item"), HtmlInputText).Value
-                dtrow("ItemCode") = CType(objhidFooterItemNo.FindControl("hidFooteritemCode"), HtmlInputHidden).Value
-                dtrow("Qty") = CType(objhidFooterItemNo.FindControl("txt_qty"), HtmlInputText).Value
-                dtrow("Suplytime") = CType(objhidFooterItemNo.FindControl("txt_FootersupplyTime"), HtmlInputText).Value
-                dtrow("SuplyCode") = CType(objhidFooterItemNo.FindControl("hidFooterSupplyTimeCode"), HtmlInputHidden).Value
-                dtrow("charge") = CType(objhidFooterItemNo.FindControl("hdnExtraChargable"), HtmlInputHidden).Value
-                dtrow("ItemCancel") = CType(objhidFooterItemNo.FindControl("hidExtraServiceCancel"), HtmlInputHidden).Value
-                dtrow("DietOrder") = CType(objhidFooterItemNo.FindControl("hidFooterDietOrder"), HtmlInputHidden).Value
-                dtrow("ChangeTodays") = CType(objhidFooterItemNo.FindControl("hidExtraFooterAddToday"), HtmlInputHidden).Value
-                dtrow("DietIfBilled") = CType(objhidFooterItemNo.FindControl("hidExtraFooterBilled"), HtmlInputHidden).Value
+                dtrow("DbSerialNo") = CType(objFooterCtrl.FindControl("hidExtraDBSerialNo"), HtmlInputHidden).Value
+                dtrow("PersonType") = CType(objFooterCtrl.FindControl("OptExtra_PersonType"), HtmlSelect).Value
+                dtrow("ItemName") = CType(objFooterCtrl.FindControl("txt_Item"), HtmlInputText).Value
+                dtrow("ItemCode") = CType(objFooterCtrl.FindControl("hidFooteritemCode"), HtmlInputHidden).Value
+                dtrow("Qty") = CType(objFooterCtrl.FindControl("txt_qty"), HtmlInputText).Value
+                dtrow("Suplytime") = CType(objFooterCtrl.FindControl("txt_FootersupplyTime"), HtmlInputText).Value
+                dtrow("SuplyCode") = CType(objFooterCtrl.FindControl("hidFooterSupplyTimeCode"), HtmlInputHidden).Value
+                dtrow("charge") = CType(objFooterCtrl.FindControl("hdnExtraChargable"), HtmlInputHidden).Value
+                dtrow("ItemCancel") = CType(objFooterCtrl.FindControl("hidExtraServiceCancel"), HtmlInputHidden).Value
+                dtrow("DietOrder") = CType(objFooterCtrl.FindControl("hidFooterDietOrder"), HtmlInputHidden).Value
+                dtrow("ChangeTodays") = CType(objFooterCtrl.FindControl("hidExtraFooterAddToday"), HtmlInputHidden).Value
+                dtrow("DietIfBilled") = CType(objFooterCtrl.FindControl("hidExtraFooterBilled"), HtmlInputHidden).Value
                 ' The group check runs only for a today change under a change of plan, with
                 ' DietGroup=Y in the request. Exiting here leaves the list as posted, because the
                 ' table is bound only further below.
@@ -277,17 +275,17 @@ Partial Class NS_DietBooking
                 ' A new row has already passed the duplicate filter earlier, so it is added here. An
                 ' edited row is already in the table and must not be added a second time.
                 If dtrow.RowState = DataRowState.Detached Then
-                    dtthreeDays.Rows.Add(dtrow)
+                    dtExtraDietList.Rows.Add(dtrow)
                 End If
                 ' This is set after Rows.Add. dtrow is still the table's own row, so the remark
                 ' still reaches the bound data.
-                dtrow("ItemRemarks") = CType(objhidFooterItemNo.FindControl("txtItemRmrks"), HtmlInputText).Value.Trim
-                objhidFooterItemNo = Nothing
-                dtthreeDays.AcceptChanges()
-                RptrExtraDietList.DataSource = dtthreeDays
+                dtrow("ItemRemarks") = CType(objFooterCtrl.FindControl("txtItemRmrks"), HtmlInputText).Value.Trim
+                objFooterCtrl = Nothing
+                dtExtraDietList.AcceptChanges()
+                RptrExtraDietList.DataSource = dtExtraDietList
                 RptrExtraDietList.DataBind()
                 ' DataBind recreates the footer, so the footer is fetched again here instead of
-                ' using objhidFooterItemNo. The add-today button is shown only for a change of
+                ' using objFooterCtrl. The add-today button is shown only for a change of
                 ' plan, and it has to be set again after every bind.
                 RptrExtraDietList.Controls(RptrExtraDietList.Controls.Count - 1).Controls(0).FindControl("OptExtra_PersonType").Focus()
                 If Sel_DietSetting.Value = "CP" Then
@@ -299,7 +297,7 @@ Partial Class NS_DietBooking
                 GF.RunScript(Me, "ResetDatePickers();", True)
             Case "EditRow" 'use footer control for updating the content in main header for edit
                 With RptrExtraDietList
-                    dtthreeDays.Clear()
+                    dtExtraDietList.Clear()
                     For i As Integer = 0 To RptrExtraDietList.Items.Count - 1
                         ' CommandArgument carries the clicked row's ItemSlno. Copying that value
                         ' into hidFooterItemNo is what makes the next AddRow update this row
@@ -353,10 +351,10 @@ Partial Class NS_DietBooking
             Case "DeleteRow"
                 With RptrExtraDietList
 
-                    dtthreeDays.Clear()
+                    dtExtraDietList.Clear()
 
                     For i As Integer = 0 To RptrExtraDietList.Items.Count - 1
-                        dtrow = dtthreeDays.NewRow()
+                        dtrow = dtExtraDietList.NewRow()
                         intslno = intslno + 1
                         dtrow("slno") = intslno
 
@@ -376,17 +374,17 @@ Partial Class NS_DietBooking
                         dtrow("DietIfBilled") = CType(.Items(i).FindControl("hdnBilled"), HtmlInputHidden).Value
                         dtrow("ItemRemarks") = CType(.Items(i).FindControl("hdnItemRmrks"), HtmlInputHidden).Value
                         intReapeatSlno = CInt(dtrow("ItemSlno"))
-                        dtthreeDays.Rows.Add(dtrow)
+                        dtExtraDietList.Rows.Add(dtrow)
 
                     Next
                 End With
                 ' CommandArgument must match a listed row's ItemSlno. The row is marked 'C' rather
                 ' than removed, so it stays in the list and drops out of the duplicate checks.
-                dtrow = dtthreeDays.Select("ItemSlno='" & e.CommandArgument.ToString & "'").FirstOrDefault
+                dtrow = dtExtraDietList.Select("ItemSlno='" & e.CommandArgument.ToString & "'").FirstOrDefault
                 dtrow("ItemCancel") = "C"
 
-                dtthreeDays.AcceptChanges()
-                RptrExtraDietList.DataSource = dtthreeDays
+                dtExtraDietList.AcceptChanges()
+                RptrExtraDietList.DataSource = dtExtraDietList
                 RptrExtraDietList.DataBind()
                 If Sel_DietSetting.Value = "CP" Then
                     RptrExtraDietList.Controls(RptrExtraDietList.Controls.Count - 1).Controls(0).FindControl("btnAddExtraDiet").Visible = True

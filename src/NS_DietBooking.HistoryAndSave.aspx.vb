@@ -92,7 +92,7 @@ Partial Public Class NS_DietBooking
     ''' </summary>
     Protected Sub RptrDietHistoryList_ItemCommand(ByVal source As Object, ByVal e As System.Web.UI.WebControls.RepeaterCommandEventArgs) Handles RptrDietHistoryList.ItemCommand
         Dim genObj As New GenFunction
-        Dim dtBooking As DataTable
+        Dim dtDietGroup As DataTable
         RunScript("$('#div_stopDietBook').hide();", True)
         RunScript("$('#GoBack').hide();", True)
         RunScript("NPOStatus();", True)
@@ -100,7 +100,7 @@ Partial Public Class NS_DietBooking
         Dim StrDietslno As String = strArgs(0)
         Dim strNPO As String = strArgs(1)
 
-        dtBooking = New DataTable
+        dtDietGroup = New DataTable
         ' The accordion state is 0 only when the page was opened for a diet group.
         If Request("DietGroup") <> "Y" Then
             AccordionState.Value = 1
@@ -239,11 +239,11 @@ EditBooking:
                 ' The group list loads only for diet groups. hdndietgroup takes the first group's
                 ' code and is left unchanged when there are none.
                 If Request("DietGroup") = "Y" Then
-                    dtBooking = dietBLL.LoadDietGroupList(objdtobooking, "D", "", "DIETBOOK")
-                    If dtBooking.Rows.Count > 0 Then
-                        RptDietGroup.DataSource = dtBooking
+                    dtDietGroup = dietBLL.LoadDietGroupList(objdtobooking, "D", "", "DIETBOOK")
+                    If dtDietGroup.Rows.Count > 0 Then
+                        RptDietGroup.DataSource = dtDietGroup
                         RptDietGroup.DataBind()
-                        hdndietgroup.Value = dtBooking(0)("DgCode")
+                        hdndietgroup.Value = dtDietGroup(0)("DgCode")
                     End If
                 End If
                 genObj.RunScript(Me, "NPOStatus();", False)

@@ -70,7 +70,7 @@ Partial Public Class NS_DietBooking
             Dim objPtBL As New PatientBLL
             Dim objDieBL As New DiataryBLL
             Dim dtck As New DataTable
-            Dim strpNo As String = "", strpNoIP As String = "", strIpNo As String = ""
+            Dim strCondition As String = "", strpNoIP As String = "", strIpNo As String = ""
             Dim objgencmd As New GenFunction
             Dim strDType As String = ""
             Dim strRoom As String
@@ -78,7 +78,7 @@ Partial Public Class NS_DietBooking
             Dim AgeVal As New Text.StringBuilder()
             If Request("pt_no") <> "" And Request("IpNo") <> "" Then
 
-                strpNo += " AND PT_NO='" & Request("pt_no") & "'  "
+                strCondition += " AND PT_NO='" & Request("pt_no") & "'  "
                 objDt = objDieBL.GetInPatientInfo(Request("IpNo").ToString)
                 divLbl_pId.InnerText = Request("pt_no").ToString
                 hdnPatNo.Value = Request("pt_no").ToString
@@ -102,10 +102,10 @@ Partial Public Class NS_DietBooking
                     strpNoIP = objPtBL.PatientNumberConvert(Txtptno.Value.Trim())
                     Txtptno.Value = strpNoIP
                     hdnptno.Value = strpNoIP
-                    strpNo += " AND PT_NO='" & Txtptno.Value.Trim().Replace("'", "''") & "'  "
+                    strCondition += " AND PT_NO='" & Txtptno.Value.Trim().Replace("'", "''") & "'  "
                 End If
-                If strpNo.Trim().Length > 0 Then
-                    dtck = objDieBL.chkIPPatient(strpNo)
+                If strCondition.Trim().Length > 0 Then
+                    dtck = objDieBL.chkIPPatient(strCondition)
                     If dtck.Rows.Count > 0 Then
                         strIpNo = dtck.Rows(0).Item("IP_NO")
                         hdnipno.Value = strIpNo

@@ -82,7 +82,7 @@ Partial Class NS_DietBooking
 
     Public Function saveData() As Boolean
         Dim lRtn As Boolean
-        Dim sDietList As New InPatDietBookingDto
+        Dim objDietBookingDto As New InPatDietBookingDto
         Dim FromDateTime As Date
         Dim ToDateTime As Date
         Dim objDietBookingBo As New InPatDietBookingBLL
@@ -92,17 +92,17 @@ Partial Class NS_DietBooking
 #Region "Diet Details."
 
         If (chk_Restart.Checked = True) And (CheckNpoStatus() = "N") Then
-            sDietList.NpoRestart = "Y"
-            sDietList.DocodeNp = hdnDocodeNO.Value
+            objDietBookingDto.NpoRestart = "Y"
+            objDietBookingDto.DocodeNp = hdnDocodeNO.Value
         End If
 
         If ((Request("pt_no") <> "") And (Request("IpNo") <> "")) Then
-            sDietList.PatientNo = Request("pt_no").ToString
-            sDietList.InPatNo = Request("IpNo").ToString
+            objDietBookingDto.PatientNo = Request("pt_no").ToString
+            objDietBookingDto.InPatNo = Request("IpNo").ToString
             If Request("doucode") <> "" Then
-                sDietList.OutLetCode = Request("doucode").ToString
+                objDietBookingDto.OutLetCode = Request("doucode").ToString
             Else
-                sDietList.OutLetCode = Session("OutletCode")
+                objDietBookingDto.OutLetCode = Session("OutletCode")
             End If
             If Session("hoctrue") = "Y" Then
                 oGenFunction.ConvertToDate(hdntxtfrom.Value, FromDateTime, "dd/MM/yyyy")
@@ -112,9 +112,9 @@ Partial Class NS_DietBooking
                 Date.TryParseExact(txt_toDate.Value, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, ToDateTime)
             End If
         ElseIf Request("CallFrom") = "DTDietbooking" Then
-            sDietList.PatientNo = hdnptno.Value
-            sDietList.InPatNo = hdnipno.Value
-            sDietList.OutLetCode = Session("OutletCode")
+            objDietBookingDto.PatientNo = hdnptno.Value
+            objDietBookingDto.InPatNo = hdnipno.Value
+            objDietBookingDto.OutLetCode = Session("OutletCode")
             If Session("hoctrue") = "Y" Then
                 oGenFunction.ConvertToDate(hdntxtfrom.Value, FromDateTime, "dd/MM/yyyy")
                 oGenFunction.ConvertToDate(hdntxtto.Value, ToDateTime, "dd/MM/yyyy")
@@ -124,77 +124,77 @@ Partial Class NS_DietBooking
             End If
 
         Else
-            sDietList.PatientNo = Request.QueryString("Pt_No").ToString
-            sDietList.InPatNo = Request.QueryString("IpNo").ToString
+            objDietBookingDto.PatientNo = Request.QueryString("Pt_No").ToString
+            objDietBookingDto.InPatNo = Request.QueryString("IpNo").ToString
             Date.TryParseExact(txt_frmDate.Value, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, FromDateTime)
             Date.TryParseExact(txt_toDate.Value, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, ToDateTime)
-            sDietList.BookedDate = FromDateTime
-            sDietList.BookedToDate = ToDateTime
-            sDietList.OutLetCode = Session("OutletCode")
+            objDietBookingDto.BookedDate = FromDateTime
+            objDietBookingDto.BookedToDate = ToDateTime
+            objDietBookingDto.OutLetCode = Session("OutletCode")
         End If
-        sDietList.BookedDate = FromDateTime
-        sDietList.BookedToDate = ToDateTime
+        objDietBookingDto.BookedDate = FromDateTime
+        objDietBookingDto.BookedToDate = ToDateTime
         sdate = DateTime.Now.ToString("dd/MM/yyyy HH:mm:ss", CultureInfo.InvariantCulture)
         Dim UserEdDate As DateTime
         oGenFunction.ConvertToDate(sdate, UserEdDate, "dd/MM/yyyy HH:mm:ss")
-        sDietList.USEREDDATE = UserEdDate
-        sDietList.Bedcode = hdnBedCode.Value
-        sDietList.UserCode = Session("UserCode")
+        objDietBookingDto.USEREDDATE = UserEdDate
+        objDietBookingDto.Bedcode = hdnBedCode.Value
+        objDietBookingDto.UserCode = Session("UserCode")
         If Request("Cmodule") = "NS" Then
-            sDietList.NSUSCODE = Session("UserCode")
+            objDietBookingDto.NSUSCODE = Session("UserCode")
             sdate = DateTime.Now.ToString("dd/MM/yyyy HH:mm:ss", CultureInfo.InvariantCulture)
             Dim NSEDDATE As DateTime
             oGenFunction.ConvertToDate(sdate, NSEDDATE, "dd/MM/yyyy HH:mm:ss")
-            sDietList.NSEDDATE = NSEDDATE
+            objDietBookingDto.NSEDDATE = NSEDDATE
         End If
-        sDietList.HospitalCode = Session("HoCode")
+        objDietBookingDto.HospitalCode = Session("HoCode")
         If OptServiceType.Value = "N" Then
-            sDietList.DietType = "N"
+            objDietBookingDto.DietType = "N"
         Else
-            sDietList.DietType = "V"
+            objDietBookingDto.DietType = "V"
         End If
-        sDietList.DietRemarks = txt_remarks.Value
+        objDietBookingDto.DietRemarks = txt_remarks.Value
         If rdo_DispNeed.Checked = True Then
-            sDietList.NeedDisposable = True
+            objDietBookingDto.NeedDisposable = True
         Else
-            sDietList.NeedDisposable = False
+            objDietBookingDto.NeedDisposable = False
         End If
         If Not txttotalCalorie.Value = "" Then
-            sDietList.TOTALCALORIE = txttotalCalorie.Value
+            objDietBookingDto.TOTALCALORIE = txttotalCalorie.Value
         Else
-            sDietList.TOTALCALORIE = ""
+            objDietBookingDto.TOTALCALORIE = ""
         End If
 
         If Sel_DietSetting.Value = "CP" Then
             'CPDate
-            sDietList.ChangePlan = "Y"
-            sDietList.DietChange = True
+            objDietBookingDto.ChangePlan = "Y"
+            objDietBookingDto.DietChange = True
             Date.TryParseExact(txt_CPDate.Value, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, FromDateTime)
             Date.TryParseExact(txt_CPDate.Value, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, ToDateTime)
             Dim dCurDtdate As DateTime
             Date.TryParseExact(txt_frmDate.Value, "dd/MM/yyyy", System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.AdjustToUniversal, dCurDtdate)
-            sDietList.BookedDate = FromDateTime
-            sDietList.BookedToDate = ToDateTime
-            sDietList.CpCurdate = dCurDtdate
+            objDietBookingDto.BookedDate = FromDateTime
+            objDietBookingDto.BookedToDate = ToDateTime
+            objDietBookingDto.CpCurdate = dCurDtdate
         End If
 #End Region
 
 #Region "diet Group."
-        sDietList.DietList.Clear()
+        objDietBookingDto.DietList.Clear()
         Dim Itemcount As Integer = 0
-        Dim itmCanceled As String = ""
+        Dim dgCde As String = ""
         For Each rptitm As System.Web.UI.WebControls.RepeaterItem In RptDietGroup.Items
             Dim itmcancel As HtmlControls.HtmlInputHidden = rptitm.FindControl("hdnDGItemCancel")
             If itmcancel.Value <> "C" Then
-                Dim DgList As New DietItem
+                Dim DietGroupItem As New DietItem
                 Itemcount += 1
-                Dim Dietgtype As HtmlControls.HtmlInputHidden = rptitm.FindControl("hdnDGPersonType")
-                DgList.DietBookedToPerson = Dietgtype.Value
+                Dim PersonType As HtmlControls.HtmlInputHidden = rptitm.FindControl("hdnDGPersonType")
+                DietGroupItem.DietBookedToPerson = PersonType.Value
                 Dim dietgroupcode As HtmlControls.HtmlInputHidden = rptitm.FindControl("hdnDGCode")
-                DgList.DgCode = dietgroupcode.Value
-                itmCanceled = dietgroupcode.Value
-                DgList.DietBookOrders = CStr(Itemcount)
-                sDietList.DietList.Add(DgList)
+                DietGroupItem.DgCode = dietgroupcode.Value
+                dgCde = dietgroupcode.Value
+                DietGroupItem.DietBookOrders = CStr(Itemcount)
+                objDietBookingDto.DietList.Add(DietGroupItem)
 
             End If
         Next
@@ -204,31 +204,31 @@ Partial Class NS_DietBooking
         For Each rptitm As System.Web.UI.WebControls.RepeaterItem In RptrDietEntryTable.Items
             Dim itmcancel As HtmlControls.HtmlInputHidden = rptitm.FindControl("hdndietLItemCancel")
             If itmcancel.Value <> "C" Then
-                Dim DietList1 As New DietItem
+                Dim DietItem As New DietItem
                 Itemcount += 1
-                Dim Dietgtype As HtmlControls.HtmlInputHidden = rptitm.FindControl("hdndietLPersonType")
-                DietList1.DietBookedToPerson = Dietgtype.Value
+                Dim PersonType As HtmlControls.HtmlInputHidden = rptitm.FindControl("hdndietLPersonType")
+                DietItem.DietBookedToPerson = PersonType.Value
                 Dim FoodCode As HtmlControls.HtmlInputHidden = rptitm.FindControl("hdndietLDietCode")
-                DietList1.DietCode = FoodCode.Value
-                Dim FoodCode1 As HtmlControls.HtmlInputHidden = rptitm.FindControl("hdndietLSupplyCode")
-                DietList1.SupplyTimeCode = FoodCode1.Value
-                DietList1.DgCode = itmCanceled
-                DietList1.DietBookOrders = CStr(Itemcount)
+                DietItem.DietCode = FoodCode.Value
+                Dim SupplyCode As HtmlControls.HtmlInputHidden = rptitm.FindControl("hdndietLSupplyCode")
+                DietItem.SupplyTimeCode = SupplyCode.Value
+                DietItem.DgCode = dgCde
+                DietItem.DietBookOrders = CStr(Itemcount)
                 Dim dietqty As HtmlControls.HtmlInputHidden = rptitm.FindControl("hdnDietQty")
-                DietList1.Qty = dietqty.Value
+                DietItem.Qty = dietqty.Value
                 If Sel_DietSetting.Value = "CP" Then
                     Dim dietdate As HtmlControls.HtmlInputHidden = rptitm.FindControl("hdnChangetodays")
                     If dietdate.Value = "Y" Then
-                        DietList1.AddDietToday = True
-                        sDietList.AddDietTodaymast = True
+                        DietItem.AddDietToday = True
+                        objDietBookingDto.AddDietTodaymast = True
                     Else
-                        DietList1.AddDietToday = False
+                        DietItem.AddDietToday = False
                     End If
                 Else
-                    DietList1.AddDietToday = False
+                    DietItem.AddDietToday = False
                 End If
 
-                sDietList.DietList.Add(DietList1)
+                objDietBookingDto.DietList.Add(DietItem)
             End If
         Next
 #End Region
@@ -237,42 +237,42 @@ Partial Class NS_DietBooking
             Dim itmcancel As HtmlControls.HtmlInputHidden = rptitm.FindControl("hidExtraCancel")
             If itmcancel.Value <> "C" Then
                 Itemcount += 1
-                Dim DietList2 As New DietItem
-                Dim Dietgtype As HtmlControls.HtmlInputHidden = rptitm.FindControl("hidExtraPersonType")
-                DietList2.DietBookedToPerson = Dietgtype.Value
+                Dim ExtraDietItem As New DietItem
+                Dim PersonType As HtmlControls.HtmlInputHidden = rptitm.FindControl("hidExtraPersonType")
+                ExtraDietItem.DietBookedToPerson = PersonType.Value
                 Dim FoodCode As HtmlControls.HtmlInputHidden = rptitm.FindControl("hidExtraItemCode")
-                DietList2.ExtraFoodCode = FoodCode.Value
+                ExtraDietItem.ExtraFoodCode = FoodCode.Value
                 Dim dietqty As HtmlControls.HtmlInputHidden = rptitm.FindControl("hidExtraQty")
-                DietList2.Qty = dietqty.Value
+                ExtraDietItem.Qty = dietqty.Value
                 Dim rptsupcode As HtmlControls.HtmlInputHidden = rptitm.FindControl("hidExtraSuplyCode")
-                DietList2.SupplyTimeCode = rptsupcode.Value
-                DietList2.DietBookOrders = CStr(Itemcount)
-                DietList2.DgCode = itmCanceled
+                ExtraDietItem.SupplyTimeCode = rptsupcode.Value
+                ExtraDietItem.DietBookOrders = CStr(Itemcount)
+                ExtraDietItem.DgCode = dgCde
                 Dim Extracharge As HtmlControls.HtmlInputHidden = rptitm.FindControl("hidExtraCharge")
-                DietList2.Chargeable = IIf(Extracharge.Value = "Y", True, False)
+                ExtraDietItem.Chargeable = IIf(Extracharge.Value = "Y", True, False)
 
                 If Sel_DietSetting.Value = "CP" Then
                     Dim ExtraCPdate As HtmlControls.HtmlInputHidden = rptitm.FindControl("hidExtraDietAddToday")
                     If ExtraCPdate.Value = "Y" Then
-                        DietList2.AddDietToday = True
-                        sDietList.AddDietTodaymast = True
+                        ExtraDietItem.AddDietToday = True
+                        objDietBookingDto.AddDietTodaymast = True
                     Else
-                        DietList2.AddDietToday = False
+                        ExtraDietItem.AddDietToday = False
                     End If
                 Else
-                    DietList2.AddDietToday = False
+                    ExtraDietItem.AddDietToday = False
                 End If
                 Dim HdnFoodRmrks As HtmlControls.HtmlInputHidden = rptitm.FindControl("hdnItemRmrks")
-                DietList2.ItemRemarks = HdnFoodRmrks.Value
-                sDietList.DietList.Add(DietList2)
+                ExtraDietItem.ItemRemarks = HdnFoodRmrks.Value
+                objDietBookingDto.DietList.Add(ExtraDietItem)
             End If
         Next
 
 #End Region
         If Request("CallFrom") = "DRL" Then
-            lRtn = objDietBookingBo.InsertDietRequest(sDietList, Request("reqid"))
+            lRtn = objDietBookingBo.InsertDietRequest(objDietBookingDto, Request("reqid"))
         Else
-            lRtn = objDietBookingBo.InsertDietRequest(sDietList, "")
+            lRtn = objDietBookingBo.InsertDietRequest(objDietBookingDto, "")
         End If
         Return lRtn
     End Function

@@ -22,16 +22,16 @@ Partial Public Class NS_DietBooking
     Protected Sub btnSortSupplyTimeEntry_ServerClick(sender As Object, e As EventArgs) Handles btnSortSupplyTimeEntry.ServerClick
         Dim objGenFun As New GenFunction
         Dim objDietBooking As New Cylaza.Mediware.CAS.Domain.InPatDietBookingBLL
-        Dim mdttable As DataTable
+        Dim dtSorted As DataTable
         Dim drRow As DataRow
         Dim dt As New DataTable
-        Dim SupplyTime As String = ""
-        mdttable = New DataTable
+        Dim SupplyCodes As String = ""
+        dtSorted = New DataTable
         Dim ItemSlnocount As Integer
         Dim strSupplyCode As New StringBuilder
         ItemSlnocount = 0
         objGenFun.RunScript(Me, "ResetDatePickers();", True)
-        With mdttable
+        With dtSorted
             .Columns.Add("slno")
             .Columns.Add("ItemSlno")
             .Columns.Add("DbSerialNo")
@@ -51,17 +51,17 @@ Partial Public Class NS_DietBooking
             For I = 0 To RptrDietEntryTable.Items.Count - 1
                 strSupplyCode.Append("'" + CType(RptrDietEntryTable.Items(I).FindControl("hdndietLSupplyCode"), HtmlInputHidden).Value.Replace("'", "''") + "',")
             Next
-            SupplyTime = strSupplyCode.Remove(strSupplyCode.Length - 1, 1).ToString
-            If SupplyTime <> "" Then
-                dt = objDietBooking.GetSupplyRank(SupplyTime)
+            SupplyCodes = strSupplyCode.Remove(strSupplyCode.Length - 1, 1).ToString
+            If SupplyCodes <> "" Then
+                dt = objDietBooking.GetSupplyRank(SupplyCodes)
             End If
             If dt.Rows.Count > 0 Then
                 With RptrDietEntryTable
-                    mdttable.Clear()
+                    dtSorted.Clear()
                     For J = 0 To dt.Rows.Count - 1
                         For i = 0 To RptrDietEntryTable.Items.Count - 1
                             If dt.Rows(J)("CS_CODE") = CType(RptrDietEntryTable.Items(i).FindControl("hdndietLSupplyCode"), HtmlInputHidden).Value Then
-                                drRow = mdttable.NewRow()
+                                drRow = dtSorted.NewRow()
                                 ItemSlnocount = ItemSlnocount + 1
                                 drRow("slno") = ItemSlnocount
                                 drRow("ItemSlno") = CType(RptrDietEntryTable.Items(i).FindControl("hdndietLItemId"), HtmlInputHidden).Value
@@ -76,12 +76,12 @@ Partial Public Class NS_DietBooking
                                 drRow("ChangeTodays") = CType(RptrDietEntryTable.Items(i).FindControl("hdnChangetodays"), HtmlInputHidden).Value
                                 drRow("DietIfBilled") = CType(RptrDietEntryTable.Items(i).FindControl("hdnBilled"), HtmlInputHidden).Value
                                 drRow("Qty") = CType(RptrDietEntryTable.Items(i).FindControl("hdnDietQty"), HtmlInputHidden).Value
-                                mdttable.Rows.Add(drRow)
+                                dtSorted.Rows.Add(drRow)
                             End If
                         Next
                     Next
                 End With
-                RptrDietEntryTable.DataSource = mdttable
+                RptrDietEntryTable.DataSource = dtSorted
                 RptrDietEntryTable.DataBind()
                 RptrDietEntryTable.Controls(RptrDietEntryTable.Controls.Count - 1).Controls(0).FindControl("OptDiet_PersonType").Focus()
                 If Sel_DietSetting.Value = "CP" Then
@@ -104,17 +104,17 @@ Partial Public Class NS_DietBooking
     Protected Sub btnSoutSupplyTimeExtra_ServerClick(sender As Object, e As EventArgs) Handles btnSoutSupplyTimeExtra.ServerClick
         Dim objGenFun As New GenFunction
         Dim objDietBooking As New Cylaza.Mediware.CAS.Domain.InPatDietBookingBLL
-        Dim mdttable As DataTable
+        Dim dtSorted As DataTable
         Dim drRow As DataRow
         Dim dt As New DataTable
-        Dim SupplyTime As String = ""
-        mdttable = New DataTable
+        Dim SupplyCodes As String = ""
+        dtSorted = New DataTable
         Dim ItemSlnocount As Integer
         Dim strSupplyCode As New StringBuilder
         ItemSlnocount = 0
         objGenFun.RunScript(Me, "ResetDatePickers();", False)
         RunScript("DispNpo();", False)
-        With mdttable
+        With dtSorted
             .Columns.Add("slno")
             .Columns.Add("ItemSlno")
             .Columns.Add("DbSerialNo")
@@ -137,17 +137,17 @@ Partial Public Class NS_DietBooking
             For I = 0 To RptrExtraDietList.Items.Count - 1
                 strSupplyCode.Append("'" + CType(RptrExtraDietList.Items(I).FindControl("hidExtraSuplyCode"), HtmlInputHidden).Value.Replace("'", "''") + "',")
             Next
-            SupplyTime = strSupplyCode.Remove(strSupplyCode.Length - 1, 1).ToString
-            If SupplyTime <> "" Then
-                dt = objDietBooking.GetSupplyRank(SupplyTime)
+            SupplyCodes = strSupplyCode.Remove(strSupplyCode.Length - 1, 1).ToString
+            If SupplyCodes <> "" Then
+                dt = objDietBooking.GetSupplyRank(SupplyCodes)
             End If
             If dt.Rows.Count > 0 Then
                 With RptrExtraDietList
-                    mdttable.Clear()
+                    dtSorted.Clear()
                     For J = 0 To dt.Rows.Count - 1
                         For i = 0 To RptrExtraDietList.Items.Count - 1
                             If dt.Rows(J)("CS_CODE") = CType(RptrExtraDietList.Items(i).FindControl("hidExtraSuplyCode"), HtmlInputHidden).Value Then
-                                drRow = mdttable.NewRow()
+                                drRow = dtSorted.NewRow()
                                 ItemSlnocount = ItemSlnocount + 1
                                 drRow("slno") = ItemSlnocount
                                 drRow("ItemSlno") = CType(RptrExtraDietList.Items(i).FindControl("hidExtraItemSlno"), HtmlInputHidden).Value
@@ -164,12 +164,12 @@ Partial Public Class NS_DietBooking
                                 drRow("ChangeTodays") = CType(RptrExtraDietList.Items(i).FindControl("hidExtraDietAddToday"), HtmlInputHidden).Value
                                 drRow("DietIfBilled") = CType(RptrExtraDietList.Items(i).FindControl("hdnBilled"), HtmlInputHidden).Value
                                 drRow("ItemRemarks") = CType(RptrExtraDietList.Items(i).FindControl("hdnItemRmrks"), HtmlInputHidden).Value
-                                mdttable.Rows.Add(drRow)
+                                dtSorted.Rows.Add(drRow)
                             End If
                         Next
                     Next
                 End With
-                RptrExtraDietList.DataSource = mdttable
+                RptrExtraDietList.DataSource = dtSorted
                 RptrExtraDietList.DataBind()
                 RptrExtraDietList.Controls(RptrExtraDietList.Controls.Count - 1).Controls(0).FindControl("OptExtra_PersonType").Focus()
                 If Sel_DietSetting.Value = "CP" Then
@@ -193,17 +193,17 @@ Partial Public Class NS_DietBooking
     <WebMethod()> _
     Public Shared Function CancelDiet(paramData As Dictionary(Of String, String)) As String
         Dim objGenFun As New GenFunction
-        Dim dtresult As String = "N"
+        Dim wholeGroup As String = "N"
         Dim DbDate As Date
         Dim obj As New Cylaza.Mediware.CAS.Domain.DietApprovalBLL
         Try
             Dim DbDate1 As String = paramData("dbddate")
             objGenFun.ConvertToDate(DbDate1, DbDate, "dd/MM/yyyy")
             If paramData("DietGroup") = "Y" And Not paramData("dietchange") = "Y" Then
-                dtresult = "Y"
+                wholeGroup = "Y"
             End If
             If paramData("Dbsno") <> "" Then
-                If obj.CancelDiet(paramData("Dbsno"), dtresult, paramData("ipno")) = True Then
+                If obj.CancelDiet(paramData("Dbsno"), wholeGroup, paramData("ipno")) = True Then
                     Return "Success"
                 Else
                     Return "failure"
@@ -212,8 +212,8 @@ Partial Public Class NS_DietBooking
                 Return "failure"
             End If
         Catch ex As Exception
-            Dim objIp As New GenFunction
-            objIp.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
+            Dim objGen As New GenFunction
+            objGen.AddToLogFile("Method : " & System.Reflection.MethodBase.GetCurrentMethod().Name & " , Exception: " & ex.Message & " Exception Path : " & System.Web.HttpContext.Current.Request.RawUrl, ex, "", "")
             Return "failure"
         End Try
     End Function

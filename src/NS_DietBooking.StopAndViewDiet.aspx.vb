@@ -214,8 +214,8 @@ Partial Public Class NS_DietBooking
 
         Dim InPatDietBookingBLLObj As New Cylaza.Mediware.CAS.Domain.InPatDietBookingBLL
         Dim InPatDietBookingDTOObj As New Cylaza.Mediware.CAS.Core.InPatDietBookingDto
-        Dim Dattable As DataTable = New DataTable
-        Dim DATAT As DataTable = New DataTable
+        Dim dtDetails As DataTable = New DataTable
+        Dim dtDietList As DataTable = New DataTable
         Dim extradatatable As DataTable = New DataTable
         Dim dtDietGroup As DataTable = New DataTable
         Try
@@ -225,11 +225,11 @@ Partial Public Class NS_DietBooking
             InPatDietBookingDTOObj.DietBookSlNo = Dietslno
             hdnEditSlNo.Value = Dietslno
 
-            Dattable = InPatDietBookingBLLObj.getDietBookedSummary(InPatDietBookingDTOObj, "")
+            dtDetails = InPatDietBookingBLLObj.getDietBookedSummary(InPatDietBookingDTOObj, "")
 
             ' Only the first summary row is read. An empty result throws here, and the catch below
             ' only logs it, so the form keeps whatever was already filled in.
-            Dim DietDate As Date = Dattable(0)("BookedFromDate")
+            Dim DietDate As Date = dtDetails(0)("BookedFromDate")
 
 
             ' When DietChange is Y, the dates already in the boxes are kept instead of the booked
@@ -280,20 +280,20 @@ Partial Public Class NS_DietBooking
 
 
             ' Any value other than Y, including blank, selects the no-disposable option.
-            If Dattable(0)("Disposable").ToString.Trim = "Y" Then
+            If dtDetails(0)("Disposable").ToString.Trim = "Y" Then
                 rdo_DispNeed.Checked = True
                 rdo_DispVoid.Checked = False
             Else
                 rdo_DispNeed.Checked = False
                 rdo_DispVoid.Checked = True
             End If
-            If Dattable(0)("TotalCalorie").ToString.Trim <> "" Then
-                txttotalCalorie.Value = Dattable(0)("TotalCalorie").ToString
+            If dtDetails(0)("TotalCalorie").ToString.Trim <> "" Then
+                txttotalCalorie.Value = dtDetails(0)("TotalCalorie").ToString
             Else
                 txttotalCalorie.Value = ""
             End If
             ' Any diet type other than V is shown as non-veg.
-            If Dattable(0)("DietType") = "V" Then
+            If dtDetails(0)("DietType") = "V" Then
                 OptServiceType.SelectedIndex = 0
                 hdn_Veg_NonVeg.Value = "V"
             Else
@@ -301,43 +301,43 @@ Partial Public Class NS_DietBooking
                 hdn_Veg_NonVeg.Value = "N"
             End If
             ' A DBNull remark leaves the box empty, as cleared above.
-            If IsDBNull(Dattable(0)("DietRemark")) <> True Then
-                txt_remarks.Value = Dattable(0)("DietRemark")
+            If IsDBNull(dtDetails(0)("DietRemark")) <> True Then
+                txt_remarks.Value = dtDetails(0)("DietRemark")
             End If
 
 
-            DATAT = InPatDietBookingBLLObj.getPatientDayDietList(InPatDietBookingDTOObj, "D", "", "DIETBOOK")
+            dtDietList = InPatDietBookingBLLObj.getPatientDayDietList(InPatDietBookingDTOObj, "D", "", "DIETBOOK")
             ' The repeater templates bind to these target names. A source column missing from the
             ' result throws and ends the load.
-            DATAT.Columns("RowSlno").ColumnName = "ItemSlno"
-            DATAT.Columns("DefaultCount").ColumnName = "Slno"
-            DATAT.Columns("DietSlno").ColumnName = "DbSerialNo"
-            DATAT.Columns("DietPersonType").ColumnName = "PersonType"
-            DATAT.Columns("DietDesc").ColumnName = "DietType"
-            DATAT.Columns("DietCode").ColumnName = "DietCode"
-            DATAT.Columns("SuplyTime").ColumnName = "SupplyTime"
-            DATAT.Columns("SupplyTimeCode").ColumnName = "SupplyCode"
-            DATAT.Columns("DietCancel").ColumnName = "ItemCancel"
-            DATAT.Columns("DietOrder").ColumnName = "DietOrder"
+            dtDietList.Columns("RowSlno").ColumnName = "ItemSlno"
+            dtDietList.Columns("DefaultCount").ColumnName = "Slno"
+            dtDietList.Columns("DietSlno").ColumnName = "DbSerialNo"
+            dtDietList.Columns("DietPersonType").ColumnName = "PersonType"
+            dtDietList.Columns("DietDesc").ColumnName = "DietType"
+            dtDietList.Columns("DietCode").ColumnName = "DietCode"
+            dtDietList.Columns("SuplyTime").ColumnName = "SupplyTime"
+            dtDietList.Columns("SupplyTimeCode").ColumnName = "SupplyCode"
+            dtDietList.Columns("DietCancel").ColumnName = "ItemCancel"
+            dtDietList.Columns("DietOrder").ColumnName = "DietOrder"
             ' Adding a column with a DefaultValue fills only rows added after this point. Rows
             ' already in the table get DBNull, so the loop below writes "N" into each one.
-            DATAT.Columns.Add("ChangeTodays").DefaultValue = "N"
-            DATAT.Columns("DietIfBilled").ColumnName = "DietIfBilled"
-            DATAT.Columns("Qty").ColumnName = "Qty"
+            dtDietList.Columns.Add("ChangeTodays").DefaultValue = "N"
+            dtDietList.Columns("DietIfBilled").ColumnName = "DietIfBilled"
+            dtDietList.Columns("Qty").ColumnName = "Qty"
 
-            For Each row As DataRow In DATAT.Rows
+            For Each row As DataRow In dtDietList.Rows
                 row("ChangeTodays") = "N"
             Next
 
             ' The billed flag is cleared unless the page was opened from approval with a booking
             ' number. This is the same test that sets hdnPageState to "E" below.
             If Request("CallFrom") <> "DtAppr" And Request("DBslno") = "" Then
-                For Each row As DataRow In DATAT.Rows
+                For Each row As DataRow In dtDietList.Rows
                     row("DietIfBilled") = "N"
                 Next
             End If
 
-            RptrDietEntryTable.DataSource = DATAT
+            RptrDietEntryTable.DataSource = dtDietList
             RptrDietEntryTable.DataBind()
             ' The last control of a bound Repeater is its footer item, so btnAddDiet must sit in
             ' the footer template. Without that footer, FindControl finds nothing here and the

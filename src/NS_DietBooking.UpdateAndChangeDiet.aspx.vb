@@ -73,9 +73,9 @@ Partial Class NS_DietBooking
             objDietBookingDto.UserCode = Session("UserCode")
             Dim _curentDt As DateTime = DateTime.Now()
             Dim usereddate As String = _curentDt.ToString("dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture)
-            Dim _nsedDt As DateTime
-            GenFun.ConvertToDate(usereddate, _nsedDt, "dd/MM/yyyy HH:mm:ss")
-            objDietBookingDto.USEREDDATE = _nsedDt
+            Dim _userEdDate As DateTime
+            GenFun.ConvertToDate(usereddate, _userEdDate, "dd/MM/yyyy HH:mm:ss")
+            objDietBookingDto.USEREDDATE = _userEdDate
             objDietBookingDto.OutLetCode = Session("OutletCode")
             objDietBookingDto.HospitalCode = Session("HoCode")
             objDietBookingDto.DietType = hdn_Veg_NonVeg.Value
@@ -130,18 +130,18 @@ Partial Class NS_DietBooking
 
             For i As Integer = 0 To RptDietGroup.Items.Count - 1
 
-                Dim objUT_SpcilAllocDietBooking As New DietItem()
+                Dim DietGroupItem As New DietItem()
                 counter = counter + 1
 
-                objUT_SpcilAllocDietBooking.DietBookedToPerson = DirectCast(RptDietGroup.Items(i).FindControl("hdnDGPersonType"), System.Web.UI.HtmlControls.HtmlInputHidden).Value
-                objUT_SpcilAllocDietBooking.DgCode = DirectCast(RptDietGroup.Items(i).FindControl("hdnDGCode"), System.Web.UI.HtmlControls.HtmlInputHidden).Value
-                dgCde = objUT_SpcilAllocDietBooking.DgCode
+                DietGroupItem.DietBookedToPerson = DirectCast(RptDietGroup.Items(i).FindControl("hdnDGPersonType"), System.Web.UI.HtmlControls.HtmlInputHidden).Value
+                DietGroupItem.DgCode = DirectCast(RptDietGroup.Items(i).FindControl("hdnDGCode"), System.Web.UI.HtmlControls.HtmlInputHidden).Value
+                dgCde = DietGroupItem.DgCode
 
                 objDietBookingDto.Dietcodemast = dgCde
 
-                objUT_SpcilAllocDietBooking.DietBookOrders = DirectCast(RptDietGroup.Items(i).FindControl("hdnDGOrder"), System.Web.UI.HtmlControls.HtmlInputHidden).Value
-                objUT_SpcilAllocDietBooking.ListDbState = DirectCast(RptDietGroup.Items(i).FindControl("hdnDGItemCancel"), System.Web.UI.HtmlControls.HtmlInputHidden).Value
-                objDietBookingDto.DietList.Add(objUT_SpcilAllocDietBooking)
+                DietGroupItem.DietBookOrders = DirectCast(RptDietGroup.Items(i).FindControl("hdnDGOrder"), System.Web.UI.HtmlControls.HtmlInputHidden).Value
+                DietGroupItem.ListDbState = DirectCast(RptDietGroup.Items(i).FindControl("hdnDGItemCancel"), System.Web.UI.HtmlControls.HtmlInputHidden).Value
+                objDietBookingDto.DietList.Add(DietGroupItem)
 
             Next
 
@@ -400,10 +400,10 @@ Partial Class NS_DietBooking
                     objDietBookingDto.BookedToDate = _curentToDate
                 End If
                 Dim _curentDt As DateTime = DateTime.Now()
-                Dim nsedDateTime As String = _curentDt.ToString("dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture)
-                Dim nsedDate As DateTime
-                GenFun.ConvertToDate(nsedDateTime, nsedDate, "dd/MM/yyyy HH:mm:ss")
-                objDietBookingDto.USEREDDATE = nsedDate
+                Dim usereddate As String = _curentDt.ToString("dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture)
+                Dim _userEdDate As DateTime
+                GenFun.ConvertToDate(usereddate, _userEdDate, "dd/MM/yyyy HH:mm:ss")
+                objDietBookingDto.USEREDDATE = _userEdDate
 
             Else
                 objDietBookingDto.PatientNo = Request.QueryString("Pt_No").ToString()
