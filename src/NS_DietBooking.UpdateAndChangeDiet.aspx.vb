@@ -245,15 +245,15 @@ Partial Class NS_DietBooking
                 Dim i As Integer = 0
                 While Datareader.Read
                     If i < dtchk.Rows.Count - 1 Then
-                        str = str + Split(Convert.ToDateTime(Datareader("BookedDate")).ToString("dd/M/yyyy"), " ")(0) + ","
+                        strBookedDates = strBookedDates + Split(Convert.ToDateTime(Datareader("BookedDate")).ToString("dd/M/yyyy"), " ")(0) + ","
 
                     Else
-                        str = str + Split(Convert.ToDateTime(Datareader("BookedDate")).ToString("dd/M/yyyy"), " ")(0)
+                        strBookedDates = strBookedDates + Split(Convert.ToDateTime(Datareader("BookedDate")).ToString("dd/M/yyyy"), " ")(0)
 
                     End If
                     i += 1
                 End While
-                hdnValidDates.Value = str
+                hdnValidDates.Value = strBookedDates
 
             End If
 

@@ -82,7 +82,7 @@ Partial Public Class NS_DietBooking
     Protected WithEvents headerGroup As System.Web.UI.HtmlControls.HtmlGenericControl
     Protected WithEvents divDietGroup As System.Web.UI.HtmlControls.HtmlGenericControl
     Protected WithEvents div_DietEntryList As System.Web.UI.HtmlControls.HtmlGenericControl
-    Public str As String = ""
+    Public strBookedDates As String = ""
     ''' <summary>
     ''' A new page object is built for every request, so this object is created fresh each time. It
     ''' is not shared between users and not kept between postbacks.
